@@ -1,0 +1,4 @@
+Partial Class CaliValiForm
+    Inherits System.Windows.Forms.Form
+
+End Class
