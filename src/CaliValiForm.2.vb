@@ -191,7 +191,6 @@ Partial Public Class CaliValiForm
         Cnn = New SQLiteConnection(SqlConnectionString)
         Dt = New DataTable
         Da = New SQLiteDataAdapter
-        TKDataGrid.DataSource = Bs
 
 
         ' The column order in this SELECT fixes the grid indices used below and in AdoptUnits: 0
@@ -203,6 +202,8 @@ Partial Public Class CaliValiForm
         Da.SelectCommand = Cmd
         Da.Fill(Dt)
         Bs.DataSource = Dt
+        ' Bound once the table is filled: under Mono the grid makes its columns only then.
+        TKDataGrid.DataSource = Bs
 
         Cmd.Dispose()
         Cnn.Close()

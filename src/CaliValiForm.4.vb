@@ -169,4 +169,11 @@ Partial Public Class CaliValiForm
         End If
     End Function
 
+    ''' <summary>
+    ''' The objective that the calibration hands to the solver.
+    ''' </summary>
+    Public Function d(x() As Double) As Double
+        Return Zielfunktionswert(x)
+    End Function
+
 End Class

@@ -9,7 +9,7 @@ Public Class PredictionForm
     ''' <summary>
     ''' Column 1 holds the concentration for the time point with the same row index.
     ''' </summary>
-    Private extConcMatrix(1000000, 10) As Double
+    Friend extConcMatrix(1000000, 10) As Double
     ''' <summary>
     ''' Number of lines read from the concentration file. It bounds the rows scaled by the exposure
     ''' factor.
@@ -37,8 +37,6 @@ Public Class PredictionForm
                     "Description " &
                     " FROM TKTDParameter"
 
-        TKDataGrid.DataSource = MyBindingSource
-
         Try
             Dim MyDataAdapter As New SQLiteDataAdapter()
             sqlDatenbank.Clear()
@@ -48,6 +46,8 @@ Public Class PredictionForm
             MyDataAdapter.SelectCommand = sqlControl
             MyDataAdapter.Fill(sqlDatenbank)
             MyBindingSource.DataSource = sqlDatenbank
+            ' Bound once the table is filled: under Mono the grid makes its columns only then.
+            TKDataGrid.DataSource = MyBindingSource
             MyConnection.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)

@@ -175,4 +175,10 @@ Partial Public Class ResultForm
         DGVStatisticStudyArray()
         StudyNameTextBox.Text = Studys(StudyComboBox.SelectedIndex + 1).Name
     End Sub
+    ''' <summary>
+    ''' The objective of the refitting profile steps.
+    ''' </summary>
+    Function MyFunc(x() As Double) As Double
+        Return CaliValiForm.Zielfunktionswert(x)
+    End Function
 End Class
