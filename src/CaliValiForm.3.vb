@@ -26,7 +26,7 @@ Partial Public Class CaliValiForm
                 ExpDataGrid.Columns.Add("col" + (i + 1).ToString(), .NamesTreatments(i))
             Next
             'die Zeitpunkte eintragen
-            ExpDataGrid.Rows.Add(.NumberTimePoints)
+            ExpDataGrid.Rows.Add(CInt(.NumberTimePoints))
             For j = 0 To .NumberTimePoints - 1
                 ExpDataGrid(0, j).Value = .MeasuredTime(j)
 

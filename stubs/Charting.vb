@@ -47,9 +47,31 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Gif
     End Enum
 
+    ''' <summary>A list that has the charts redrawn when it changes.</summary>
+    Public Class ChartElementCollection(Of T)
+        Inherits ObjectModel.Collection(Of T)
+
+        Friend Shared Event Changed()
+
+        Protected Overrides Sub InsertItem(index As Integer, item As T)
+            MyBase.InsertItem(index, item)
+            RaiseEvent Changed()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            RaiseEvent Changed()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(index As Integer)
+            MyBase.RemoveItem(index)
+            RaiseEvent Changed()
+        End Sub
+    End Class
+
     ''' <summary>A list whose entries can also be found by name.</summary>
     Public Class NamedCollection(Of T As {ChartNamedElement, New})
-        Inherits ObjectModel.Collection(Of T)
+        Inherits ChartElementCollection(Of T)
 
         Default Public Overloads ReadOnly Property Item(name As String) As T
             Get
@@ -84,7 +106,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class TitleCollection
-        Inherits ObjectModel.Collection(Of Title)
+        Inherits ChartElementCollection(Of Title)
 
         Public Overloads Function Add(text As String) As Title
             Dim element As New Title With {.Text = text}
@@ -134,7 +156,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class DataPointCollection
-        Inherits ObjectModel.Collection(Of DataPoint)
+        Inherits ChartElementCollection(Of DataPoint)
 
         Public Function AddXY(xValue As Object, yValue As Object) As Integer
             Add(New DataPoint With {.XValue = CDbl(xValue), .YValue = CDbl(yValue)})
@@ -182,6 +204,18 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
             BackColor = Color.White
+            AddHandler ChartElementCollection(Of DataPoint).Changed, AddressOf Invalidate
+            AddHandler ChartElementCollection(Of Series).Changed, AddressOf Invalidate
+            AddHandler ChartElementCollection(Of Title).Changed, AddressOf Invalidate
+            AddHandler ChartElementCollection(Of ChartArea).Changed, AddressOf Invalidate
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            RemoveHandler ChartElementCollection(Of DataPoint).Changed, AddressOf Invalidate
+            RemoveHandler ChartElementCollection(Of Series).Changed, AddressOf Invalidate
+            RemoveHandler ChartElementCollection(Of Title).Changed, AddressOf Invalidate
+            RemoveHandler ChartElementCollection(Of ChartArea).Changed, AddressOf Invalidate
+            MyBase.Dispose(disposing)
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -239,7 +273,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             Dim area = ChartAreas(0)
             Dim legendFont = If(Legends.Count > 0, Legends(0).Font, New Font(FontFamily.GenericSansSerif, 8))
             Dim legendWidth = If(Series.Any(Function(s) s.IsVisibleInLegend), Math.Min(220, bounds.Width \ 4), 0)
-            Dim plot As New Rectangle(bounds.Left + 70, top + 10, bounds.Width - 100 - legendWidth, bounds.Bottom - top - 70)
+            Dim plot As New Rectangle(bounds.Left + 90, top + 10, bounds.Width - 120 - legendWidth, bounds.Bottom - top - 70)
             If plot.Width < 10 OrElse plot.Height < 10 Then Return
 
             Dim xRange = AxisRange(area.AxisX, Series.SelectMany(Function(s) s.Points.Select(Function(p) p.XValue)))
@@ -258,7 +292,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
                 g.DrawLine(Pens.LightGray, px, plot.Top, px, plot.Bottom)
                 g.DrawLine(Pens.LightGray, plot.Left, py, plot.Right, py)
                 g.DrawString(xv.ToString("G4"), area.AxisX.LabelStyle.Font, Brushes.Black, px - 10, plot.Bottom + 3)
-                g.DrawString(yv.ToString("G4"), area.AxisY.LabelStyle.Font, Brushes.Black, plot.Left - 60, py - 7)
+                g.DrawString(yv.ToString("G4"), area.AxisY.LabelStyle.Font, Brushes.Black, plot.Left - 58, py - 7)
             Next
             g.DrawString(area.AxisX.Title, area.AxisX.TitleFont, Brushes.Black, plot.Left + plot.Width / 2.0F - 40, plot.Bottom + 22)
             Dim state = g.Save()
@@ -296,7 +330,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
             Dim legendTop = plot.Top
             For index = 0 To Series.Count - 1
                 If Not Series(index).IsVisibleInLegend Then Continue For
-                Using brush As New SolidBrush(SeriesColor(index))
+                Using brush As New SolidBrush(If(Series(index).MarkerColor.IsEmpty, SeriesColor(index), Series(index).MarkerColor))
                     g.FillRectangle(brush, plot.Right + 10, legendTop + 3, 12, 8)
                 End Using
                 g.DrawString(Series(index).Name, legendFont, Brushes.Black, New RectangleF(plot.Right + 25, legendTop, legendWidth - 25, 14))
