@@ -155,8 +155,8 @@ Partial Public Class CaliValiForm
         If Studys(StudyComboBox2.SelectedIndex + 1) Is Nothing Then Exit Sub
         ' Rows 2, 3 and 6 and column 3 (Unit) are addressed by position. They depend on the row
         ' order the TKTDParameter query returns and on the column order of its SELECT.
-        TKDataGrid.Item(3, 2).Value = Studys(StudyComboBox2.SelectedIndex + 1).CextUnit
-        TKDataGrid.Item(3, 3).Value = "1/(" + Studys(StudyComboBox2.SelectedIndex + 1).CextUnit + ") ⋅ 1 / d)"
+        TKDataGrid.Item(3, 3).Value = Studys(StudyComboBox2.SelectedIndex + 1).CextUnit
+        TKDataGrid.Item(3, 2).Value = "1/(" + Studys(StudyComboBox2.SelectedIndex + 1).CextUnit + ") ⋅ 1 / d)"
         TKDataGrid.Item(3, 6).Value = Studys(StudyComboBox2.SelectedIndex + 1).CextUnit
     End Sub
 

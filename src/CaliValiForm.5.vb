@@ -62,7 +62,7 @@ Partial Public Class CaliValiForm
                 For i = 0 To totalnumberrows
                     ' The result row is time times 24, rounded by CInt, which rounds halves to
                     ' even. For example, time 1.5 reads row 36. Column 4 of that row is used.
-                    Observed(i) = .SurvivalNumberData(i, 0) * ResultMatrix(CInt(24 * TimeData(i)), 4, Treatmentnumber)
+                    Observed(i) = .SurvivalNumberData(0, Treatmentnumber) * ResultMatrix(CInt(24 * TimeData(i)), 4, Treatmentnumber)
                     Calculated(i) = ResultMatrix(CInt(24 * TimeData(i)), 4, Treatmentnumber)
                 Next i
 

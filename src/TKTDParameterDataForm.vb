@@ -21,7 +21,6 @@ Public Class TKTDParameterDataForm
         DataGridView1.MultiSelect = True
         DataGridView2.MultiSelect = True
 
-        DataGridView1.DataSource = myBindingSource
 
         Dim connection As SQLiteConnection
         Dim command As SQLiteCommand
@@ -57,6 +56,8 @@ Public Class TKTDParameterDataForm
 
 
         myBindingSource.DataSource = myData
+        ' Bound once the table is filled: under Mono the grid makes its columns only then.
+        DataGridView1.DataSource = myBindingSource
         command.Dispose()
         connection.Close()
         With DataGridView1

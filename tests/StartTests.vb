@@ -5,11 +5,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub MainWindowShowsVersionAndOpensCalibrationWithTheNineParameters()
-        Dim main = Global.GUTS3s.My.MyProject.Forms.Infoscreen
+        Dim main = Forms.Infoscreen
         main.Show()
         Assert.Contains("1.01", main.Version.Text)
         main.CalibrationButton.PerformClick()
-        Dim cali = Global.GUTS3s.My.MyProject.Forms.CaliValiForm
+        Dim cali = Forms.CaliValiForm
         Assert.True(Module1.Calibration)
         Assert.Equal("Start Calibration", cali.StartButton.Text)
         Assert.Equal(9, cali.TKDataGrid.RowCount)
@@ -20,10 +20,10 @@ Public Class StartTests
 
     <Fact>
     Public Sub AboutShowsContactAndReleaseNotes()
-        Dim main = Global.GUTS3s.My.MyProject.Forms.Infoscreen
+        Dim main = Forms.Infoscreen
         main.Show()
         main.AboutButton.PerformClick()
-        Dim about = Global.GUTS3s.My.MyProject.Forms.AboutForm
+        Dim about = Forms.AboutForm
         Assert.Contains("1.01", about.Version.Text)
         Assert.Contains("first release", about.ReleaseRichTextBox.Text)
         Assert.Contains("Dr. Jane Doe", about.ContactRichTextBox.Text)

@@ -6,14 +6,26 @@ Imports System.IO
 ''' The forms open Data\Modeleingabedaten.sqlite beside the running exe, which under the test
 ''' runner is the test host: a fresh copy of the database is put there.
 ''' </summary>
-Public Module TestHost
+Friend Module TestHost
     Public Sub FreshDatabase()
         Dim target As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Data")
         Directory.CreateDirectory(target)
         File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHost).Assembly.CodeBase).LocalPath), "Data", "Modeleingabedaten.sqlite"), Path.Combine(target, "Modeleingabedaten.sqlite"), True)
     End Sub
 
-    ''' <summary>Closes every open form but the ones given, so each test starts alone.</summary>
+    ''' <summary>A file of the project's examples folder.</summary>
+    Public Function ExamplePath(name As String) As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHost).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "examples", name))
+    End Function
+
+    ''' <summary>The program's default form instances.</summary>
+    Public ReadOnly Property Forms As Global.GUTS3s.My.MyProject.MyForms
+        Get
+            Return Global.GUTS3s.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Closes every open form, so each test starts alone.</summary>
     Public Sub CloseForms()
         For Each form In Application.OpenForms.Cast(Of Form)().ToList()
             form.Close()
@@ -21,3 +33,47 @@ Public Module TestHost
         Application.DoEvents()
     End Sub
 End Module
+
+''' <summary>
+''' Answers the modal dialogs that a click opens, as a user would: a path typed into a file dialog
+''' (or OK on a folder or print dialog) and OK on each message box, whose text is kept.
+''' </summary>
+Public Class DialogAnswers
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Answers As Queue(Of String)
+    Private ReadOnly Ticker As New Timer With {.Interval = 200}
+
+    Public Sub New(ParamArray answers() As String)
+        Me.Answers = New Queue(Of String)(answers)
+        AddHandler Ticker.Tick, AddressOf Answer
+        Ticker.Start()
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {CType(c, T)}, Find(Of T)(c)))
+    End Function
+
+    Private Sub Answer(sender As Object, e As EventArgs)
+        For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+            Dim buttons = Find(Of Button)(dialog).ToList()
+            If dialog.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)))
+                buttons.First().PerformClick()
+            ElseIf Answers.Count > 0 Then
+                Dim path = Answers.Dequeue()
+                Dim fileName = Find(Of ComboBox)(dialog).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                If fileName IsNot Nothing AndAlso path <> "" Then fileName.Text = path
+                buttons.First(Function(b) {"Open", "Save", "OK"}.Contains(b.Text)).PerformClick()
+            Else
+                buttons.First(Function(b) b.Text = "Cancel").PerformClick()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        Ticker.Dispose()
+    End Sub
+End Class

@@ -15,6 +15,7 @@ INSERT INTO TKTDParameter VALUES ('SD/IT', 'h_b', 0.01, '1/d', 'background morta
 
 CREATE TABLE TKTDDatenbank (Substance TEXT, Species TEXT, k_in_SD REAL, k_out_SD REAL, k_k_SD REAL, z_SD REAL, k_in_IT REAL, k_out_IT REAL, alpha_IT REAL, beta_IT REAL, h_b_IT_SD REAL, Date TEXT, Comment TEXT);
 INSERT INTO TKTDDatenbank VALUES ('Example substance', 'Example species', 0.8, 0.8, 0.15, 1.5, 0.8, 0.8, 4.0, 2.5, 0.02, '01.01.2019', 'example set');
+INSERT INTO TKTDDatenbank VALUES ('Second example', 'Example species', 0.3, 0.3, 0.05, 3.0, 0.3, 0.3, 6.0, 4.0, 0.01, '01.02.2019', 'second example set');
 
 CREATE TABLE TKRegression (Species TEXT, a REAL, b REAL, x REAL, y REAL, Reference TEXT);
 -- log BCF = a log Kow + b; log(1/k_out) = x log Kow + y.
