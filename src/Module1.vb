@@ -1162,7 +1162,9 @@ Module Module1
             TheChart.SaveImage(stream, DataVisualization.Charting.ChartImageFormat.Jpeg)
 
             Using bm As New Bitmap(stream)
-                Clipboard.SetImage(bm)
+                ' Mono's clipboard reads the image only when it is asked for, so it gets a copy
+                ' that outlives this block.
+                Clipboard.SetImage(New Bitmap(bm))
 
             End Using
 
@@ -1170,13 +1172,30 @@ Module Module1
 
     End Sub
 
-    Public Sub SaveChart(ByVal TheChart As DataVisualization.Charting.Chart, ByVal Filename As String)
+    ''' <summary>
+    ''' Draws the chart as JPEG at the page origin. The image goes straight to the page: under Mono
+    ''' the clipboard gives no image back.
+    ''' </summary>
+    Public Sub PrintChart(ByVal TheChart As DataVisualization.Charting.Chart, ByVal e As Drawing.Printing.PrintPageEventArgs)
         Using stream As New System.IO.MemoryStream
 
             TheChart.SaveImage(stream, DataVisualization.Charting.ChartImageFormat.Jpeg)
 
             Using bm As New Bitmap(stream)
-                bm.Save(Filename)
+                e.Graphics.DrawImage(bm, 0, 0)
+            End Using
+
+        End Using
+    End Sub
+
+    Public Sub SaveChart(ByVal TheChart As DataVisualization.Charting.Chart, ByVal Filename As String)
+        Using stream As New System.IO.MemoryStream
+
+            TheChart.SaveImage(stream, DataVisualization.Charting.ChartImageFormat.Jpeg)
+
+            Using bm As New Bitmap(stream), file As New IO.FileStream(Filename, IO.FileMode.Create)
+                ' Through a FileStream, which maps the backslashes of the path under Mono.
+                bm.Save(file, bm.RawFormat)
 
             End Using
 

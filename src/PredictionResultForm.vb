@@ -319,21 +319,12 @@ Public Class PredictionResultForm
     End Sub
 
     ''' <summary>
-    ''' The chart goes through the clipboard, replacing whatever the user had copied. Only
-    ''' ResultChart is printed, at the page origin, and HasMorePages stays False, so the job is one
-    ''' page.
+    ''' Only ResultChart is printed, at the page origin, and HasMorePages stays False, so the job is
+    ''' one page.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
-        Using SaveImageFile As New MemoryStream()
-            ResultChart.SaveImage(SaveImageFile, DataVisualization.Charting.ChartImageFormat.Jpeg)
-            Using SaveImageBitmap As New System.Drawing.Bitmap(SaveImageFile)
-                Clipboard.SetImage(SaveImageBitmap)
-            End Using
-        End Using
-        Dim PageBitmap As Bitmap = Clipboard.GetDataObject().GetData("Bitmap", True)
-        e.Graphics.DrawImage(PageBitmap, 0, 0)
-        PageBitmap.Dispose()
+        PrintChart(ResultChart, e)
 
     End Sub
 

@@ -257,6 +257,13 @@ Partial Public Class ResultForm
 
     End Sub
 
+    ''' <summary>
+    ''' Prints the shown chart on one page, as the prediction result does.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(sender As Object, e As Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        PrintChart(ResultChart, e)
+    End Sub
+
     Private Sub KopierenToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KopierenToolStripButton.Click
         ' copy function
         If TabControl1.SelectedIndex = 0 Then

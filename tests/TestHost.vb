@@ -13,6 +13,22 @@ Friend Module TestHost
         File.Copy(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHost).Assembly.CodeBase).LocalPath), "Data", "Modeleingabedaten.sqlite"), Path.Combine(target, "Modeleingabedaten.sqlite"), True)
     End Sub
 
+    ''' <summary>The PDFs that the printer (CUPS with cups-pdf) has written so far.</summary>
+    Public Function PrintedPdfs() As String()
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), {})
+    End Function
+
+    ''' <summary>Waits up to 20 seconds for a PDF that was not among those given.</summary>
+    Public Function WaitForNewPdf(before As String()) As Boolean
+        Dim watch = Stopwatch.StartNew()
+        While watch.Elapsed.TotalSeconds < 20
+            If PrintedPdfs().Except(before).Any() Then Return True
+            Threading.Thread.Sleep(200)
+        End While
+        Return False
+    End Function
+
     ''' <summary>A file of the project's examples folder.</summary>
     Public Function ExamplePath(name As String) As String
         Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHost).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "examples", name))
