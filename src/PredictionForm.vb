@@ -192,6 +192,8 @@ Public Class PredictionForm
             extConcMatrix(0, 1) = CDbl(extConcTextBox.Text)
             extConcMatrix(1, 1) = CDbl(extConcTextBox.Text)
             extConcMatrix(2, 1) = CDbl(extConcTextBox.Text)
+            ' The exposure factor scales these three rows.
+            Werte = 2
         End If
 
         If ExposureFactorCheckBox.Checked Then
@@ -295,7 +297,8 @@ Public Class PredictionForm
                 extConcMatrix(i, 1) = txtValues(i + 1)
                 time(i) = time(i + 1)
             Next
-            DaysComboBox.SelectedIndex = time(Werte - 1)
+            ' The last data row is Werte - 2 (the header line is skipped); item n - 1 shows n days.
+            DaysComboBox.SelectedIndex = time(Werte - 2) - 1
         Else
         End If
     End Sub

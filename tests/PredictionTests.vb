@@ -1,0 +1,153 @@
+Imports System.IO
+
+Public Class PredictionTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "guts-prediction-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        FreshDatabase()
+        Directory.CreateDirectory(Folder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseForms()
+        Module1.ExactSolution = False
+        Directory.Delete(Folder, True)
+    End Sub
+
+    Private Function OpenPrediction() As PredictionForm
+        Forms.Infoscreen.Show()
+        Forms.Infoscreen.PredictionButton.PerformClick()
+        Return Forms.PredictionForm
+    End Function
+
+    ''' <summary>A constant exposure over a number of days, started from the prediction screen.</summary>
+    Private Function Predicted(concentration As String, days As Integer, Optional lc50 As Boolean = False) As PredictionResultForm
+        Dim prediction = OpenPrediction()
+        prediction.extConcTextBox.Text = concentration
+        prediction.DaysComboBox.SelectedItem = days
+        prediction.LC50CheckBox.Checked = lc50
+        prediction.StartButton.PerformClick()
+        Return Forms.PredictionResultForm
+    End Function
+
+    <Fact>
+    Public Sub DatabaseSetGoesIntoTheGridWithSubstanceSpeciesAndReference()
+        Dim prediction = OpenPrediction()
+        Assert.Equal(9, prediction.TKDataGrid.RowCount)
+        prediction.TabControl1.SelectedTab = prediction.TKTDTabPage
+        prediction.DataBaseButton.PerformClick()
+        Dim sets = Forms.TKTDDataEinlesenForm
+        sets.ParametersListView.Items(1).Checked = True
+        sets.OKButton.PerformClick()
+        Assert.Equal(3.0, CDbl(prediction.TKDataGrid.Item(2, 3).Value))
+        Assert.Equal("Second example", prediction.SubstanceTextBox.Text)
+        Assert.Equal("second example set(01.02.2019)", prediction.ReferenceTextBox.Text)
+    End Sub
+
+    ''' <summary>GUTS-SD and GUTS-IT, dominant rate, exact solution and interpolation.</summary>
+    <Theory>
+    <InlineData(False, True, False, 0)>
+    <InlineData(True, False, True, 1)>
+    Public Sub ConstantExposureGivesTheSurvivalOfEachModel(it As Boolean, dominant As Boolean, exact As Boolean, interpolation As Integer)
+        Dim prediction = OpenPrediction()
+        If it Then prediction.GUTS_ITRadioButton.Checked = True
+        prediction.DominantRateCheckBox.Checked = dominant
+        prediction.ExactCheckBox.Checked = exact
+        prediction.InterPolCextComboBox.SelectedIndex = interpolation
+        prediction.extConcTextBox.Text = "6"
+        prediction.DaysComboBox.SelectedItem = 4
+        prediction.StartButton.PerformClick()
+        Dim result = Forms.PredictionResultForm
+        Assert.True(result.Visible)
+        ' Column 0 is the unexposed control, column 1 the exposure.
+        Assert.Equal(Math.Exp(-0.04), ResultMatrix(96, 4, 0), 3)
+        Assert.InRange(ResultMatrix(96, 4, 1), 0.01, 0.9)
+        Assert.Equal(6.0, ResultMatrix(50, 1, 1), 6)
+        Assert.Contains(If(it, "GUTS-IT", "GUTS-SD"), result.ReportRTB.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileFileIsReadAndScaledByTheExposureFactor()
+        Dim prediction = OpenPrediction()
+        Using answers As New DialogAnswers(ExamplePath("ExposureProfile.txt"))
+            prediction.ChooseInputFileButton.PerformClick()
+        End Using
+        Assert.EndsWith("ExposureProfile.txt", prediction.extConcTextBox.Text)
+        ' The file's last time point is day 7.
+        Assert.Equal("7", prediction.DaysComboBox.Text)
+        prediction.ExposureFactorCheckBox.Checked = True
+        prediction.ExpFactorTextBox.Text = "2"
+        prediction.StartButton.PerformClick()
+        ' Day 1 of the file is 4, day 4 is 0, both doubled.
+        Assert.Equal(8.0, ResultMatrix(24, 1, 1), 6)
+        Assert.Equal(0.0, ResultMatrix(96, 1, 1), 6)
+        Assert.Equal(6.0, ResultMatrix(168, 1, 1), 6)
+        Assert.True(Forms.PredictionResultForm.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ResultScreenChartsReportSaveCopyPrintAndBack()
+        Dim result = Predicted("6", 4)
+        For chart = 0 To result.DiagrammComboBox.Items.Count - 1
+            result.DiagrammComboBox.SelectedIndex = chart
+            Assert.Equal(2, result.ResultChart.Series.Count)
+            Assert.Equal(97, result.ResultChart.Series(1).Points.Count)
+        Next
+        Assert.Contains("TKTD: Calculation Results", result.ReportRTB.Text)
+        Dim chartFile = Path.Combine(Folder, "chart.jpeg")
+        Using answers As New DialogAnswers(chartFile)
+            result.SpeichernToolStripButton.PerformClick()
+        End Using
+        Assert.True(File.Exists(chartFile))
+        RememberMyLastPath = Folder
+        Using answers As New DialogAnswers("")
+            result.SaveAllToolStripButton1.PerformClick()
+        End Using
+        Assert.True(File.Exists(Path.Combine(Folder, "SurvivalProbability.jpeg")))
+        Assert.True(File.Exists(Path.Combine(Folder, "LC50.jpeg")))
+        Assert.Contains("TKTD: Calculation Results", File.ReadAllText(Path.Combine(Folder, "PredictionReport.txt")))
+        Dim reportFile = Path.Combine(Folder, "Report.txt")
+        Using answers As New DialogAnswers(reportFile)
+            ' Mono 6.8 refuses to hand a document to the desktop (Access denied) once it is saved.
+            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() result.ReportButton.PerformClick())
+        End Using
+        Assert.Contains("Survival probability", File.ReadAllText(reportFile))
+        result.TabControl1.SelectedIndex = 2
+        result.KopierenToolStripButton.PerformClick()
+        Assert.Contains("TKTD: Calculation Results", Clipboard.GetText())
+        Dim printed = PrintedPdfs()
+        Using answers As New DialogAnswers("")
+            result.DruckenToolStripButton.PerformClick()
+        End Using
+        Assert.True(WaitForNewPdf(printed))
+        result.AbbrechenButton.PerformClick()
+        Assert.False(result.Visible)
+        Assert.True(Forms.PredictionForm.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub LC50TabShowsLC50OverTime()
+        Dim result = Predicted("6", 3, lc50:=True)
+        Dim lc50 = result.LCChart.Series(0).Points
+        Assert.Equal(49, lc50.Count)
+        ' A damage model: the LC50 falls as the exposure goes on.
+        Assert.True(lc50.Last().YValue < lc50.First().YValue)
+        Assert.True(lc50.Last().YValue > 0)
+    End Sub
+
+    <Fact>
+    Public Sub SafetyMarginGrowsWithTheEffect()
+        Dim result = Predicted("1", 4)
+        result.EffTextbox.Text = "10"
+        result.SaftyMarginButton.PerformClick()
+        Dim small = CDbl(result.FactorLabel.Text.Replace("A factor of", ""))
+        ' The chart is redrawn for the scaled exposure.
+        Assert.Equal(small, result.ResultChart.Series(1).Points(50).YValue, 2)
+        result.EffTextbox.Text = "50"
+        result.SaftyMarginButton.PerformClick()
+        Dim large = CDbl(result.FactorLabel.Text.Replace("A factor of", ""))
+        Assert.True(large > small AndAlso small > 1)
+    End Sub
+End Class
