@@ -113,7 +113,7 @@ Public Class CalibrationTests
             cali.StartButton.PerformClick()
             Assert.Equal({"Please add at least one study."}, answers.Messages)
         End Using
-        Assert.False(Forms.ResultForm.Visible)
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is ResultForm)
     End Sub
 
     ''' <summary>The three methods of the hb button's right-click menu.</summary>
