@@ -1211,6 +1211,18 @@ Module Module1
         Uniform = (upperbound - lowerbound) * Rnd() + lowerbound
     End Function
 
+    ''' <summary>
+    ''' Opens a saved file with the desktop's program for it. Mono 6.8 refuses to hand a document
+    ''' on ("Access denied"): the file stays saved and the refusal is shown.
+    ''' </summary>
+    Public Sub OpenWithDesktopProgram(ByVal FileName As String)
+        Try
+            Process.Start(FileName)
+        Catch ex As System.ComponentModel.Win32Exception
+            MsgBox(ex.Message & vbNewLine & FileName, MsgBoxStyle.Information)
+        End Try
+    End Sub
+
     Public Function ReplaceSpaces(ByVal a As String) As String
         Return a.Replace(" ", "")
     End Function

@@ -235,11 +235,11 @@ Public Class PredictionResultForm
         'Open the action Save
         If SaveReportFileDialog.ShowDialog = DialogResult.OK Then
             ' This writes the report generated with the same argument as the Report tab text. The
-            ' Using block closes the file before Process.Start opens it with its default program.
+            ' Using block closes the file before it is opened with its default program.
             Using ReportWriter As New StreamWriter(SaveReportFileDialog.FileName)
                 ReportWriter.Write(WriteCalculationReport(24))
             End Using
-            System.Diagnostics.Process.Start(Path.GetFullPath(SaveReportFileDialog.FileName))
+            OpenWithDesktopProgram(Path.GetFullPath(SaveReportFileDialog.FileName))
         End If
     End Sub
 

@@ -382,7 +382,7 @@ Partial Public Class ResultForm
                 ReportRTB.SaveFile(ReportSpeichernUnterDialog.FileName, RichTextBoxStreamType.PlainText)
             End If
             ' Opens the saved report with the program associated with .txt files.
-            Process.Start(Path.GetFullPath(ReportSpeichernUnterDialog.FileName))
+            OpenWithDesktopProgram(Path.GetFullPath(ReportSpeichernUnterDialog.FileName))
         End If
 
     End Sub

@@ -110,8 +110,8 @@ Public Class PredictionTests
         Assert.Contains("TKTD: Calculation Results", File.ReadAllText(Path.Combine(Folder, "PredictionReport.txt")))
         Dim reportFile = Path.Combine(Folder, "Report.txt")
         Using answers As New DialogAnswers(reportFile)
-            ' Mono 6.8 refuses to hand a document to the desktop (Access denied) once it is saved.
-            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() result.ReportButton.PerformClick())
+            result.ReportButton.PerformClick()
+            Assert.Equal({"Access denied" & vbNewLine & reportFile}, answers.Messages)
         End Using
         Assert.Contains("Survival probability", File.ReadAllText(reportFile))
         result.TabControl1.SelectedIndex = 2

@@ -121,8 +121,9 @@ Public Class ResultTests
         Dim result = Calibrated()
         Dim file = Path.Combine(Folder, "CalibrationReport.txt")
         Using answers As New DialogAnswers(file)
-            ' Mono 6.8 refuses to hand a document to the desktop (Access denied) once it is saved.
-            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() result.ReportButton.PerformClick())
+            result.ReportButton.PerformClick()
+            ' Mono 6.8 refuses to hand a document to the desktop once it is saved.
+            Assert.Equal({"Access denied" & vbNewLine & file}, answers.Messages)
         End Using
         Assert.Contains("GUTS: Calibration Results", IO.File.ReadAllText(file))
     End Sub
