@@ -422,9 +422,10 @@ Public Class PredictionResultForm
             End If
         Next i
 
+        ' The exposure rows belong to the time points in time, which every run below is given.
         For i As Integer = 0 To 24 * days
             For j As Integer = 1 To OptimiseTK
-                ExtConz(i, j) = ResultMatrix(i, 1, j)
+                ExtConz(i, j) = PredictionForm.extConcMatrix(i, j)
             Next j
         Next i
 

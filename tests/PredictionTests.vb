@@ -84,7 +84,11 @@ Public Class PredictionTests
         Assert.Equal(8.0, ResultMatrix(24, 1, 1), 6)
         Assert.Equal(0.0, ResultMatrix(96, 1, 1), 6)
         Assert.Equal(6.0, ResultMatrix(168, 1, 1), 6)
-        Assert.True(Forms.PredictionResultForm.Visible)
+        ' The safety margin scales this profile: day 1 stays twice day 3 (4 and 1, doubled).
+        Dim result = Forms.PredictionResultForm
+        result.SaftyMarginButton.PerformClick()
+        Dim exposure = result.ResultChart.Series(1).Points
+        Assert.Equal(4.0, exposure(24).YValue / exposure(72).YValue, 6)
     End Sub
 
     <Fact>
