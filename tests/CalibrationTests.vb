@@ -129,6 +129,7 @@ Public Class CalibrationTests
         Assert.InRange(CDbl(cali.FitDataGrid.Item(2, 8).Value), 0.015, 0.04)
         Assert.NotEqual(0.1, CDbl(cali.FitDataGrid.Item(2, 2).Value))
         Assert.NotEqual(5.0, CDbl(cali.FitDataGrid.Item(2, 6).Value))
+        Assert.NotEqual(3.0, CDbl(cali.FitDataGrid.Item(2, 7).Value))
         Assert.Equal(cali.FitDataGrid.Item(2, 6).Value, cali.FitDataGrid.Item(2, 3).Value)
         Dim initials = Forms.TKInitials
         Assert.True(initials.Visible)
