@@ -175,6 +175,7 @@ Partial Public Class ResultForm
         DGVStatisticStudyArray()
         StudyNameTextBox.Text = Studys(StudyComboBox.SelectedIndex + 1).Name
     End Sub
+
     ''' <summary>
     ''' The objective of the refitting profile steps.
     ''' </summary>
