@@ -60,7 +60,9 @@ Public Class ResultTests
 
     <Fact>
     Public Sub StatisticsAreGivenForNumbersAndProbabilities()
-        Dim result = Calibrated()
+        Dim result = Calibrated(2)
+        ' Per concentration, per study and over all studies.
+        Assert.Equal({"Study 1", "Study 2", "All Data"}, result.StatistikStudyDataGrid.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText).ToArray())
         result.SDataComboBox.SelectedIndex = 0
         Dim squaredNumbers = CDbl(result.StatistikDataGrid.Item(4, 5).Value)
         Assert.Equal(9, result.StatistikDataGrid.RowCount)
