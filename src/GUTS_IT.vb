@@ -195,7 +195,7 @@ Public Class GUTS_IT
                         RM(ReturnFormatcouner, 3, col) = InhibitionLocal
                         ' Survival is the untolerated fraction times the background survival
                         ' exp(-hb * t).
-                        RM(ReturnFormatcouner, 4, col) = (1 - InhibitionLocal) * Math.Exp(-Me.hbvalue * Time(cnt))
+                        RM(ReturnFormatcouner, 4, col) = (1 - InhibitionLocal) * Math.Exp(-Me.hbvalue * Time(cnt + 1))
                     End If
                     ExponentStepsize = 1
                     IntLoksumOldExt = IntLoksum

@@ -176,10 +176,15 @@ Partial Public Class ResultForm
         StudyNameTextBox.Text = Studys(StudyComboBox.SelectedIndex + 1).Name
     End Sub
 
+    ''' <summary>The parameter profiled by the loops of NumericEstimationConfidenceIntervall.</summary>
+    Dim parameterzaehler As Integer
+
     ''' <summary>
-    ''' The objective of the refitting profile steps.
+    ''' The objective of the refitting profile steps: the profiled parameter stays at its tested
+    ''' value, written into the solver's point, so only the other fitted parameters are refitted.
     ''' </summary>
     Function MyFunc(x() As Double) As Double
+        x(parameterzaehler) = Startwerte(parameterzaehler)
         Return CaliValiForm.Zielfunktionswert(x)
     End Function
 End Class

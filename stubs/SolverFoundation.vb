@@ -1,7 +1,8 @@
 ' Stand-in for the Microsoft.SolverFoundation solver library, which no registry serves: a bounded
 ' Nelder-Mead minimiser with the members the program calls. A variable whose lower and upper bounds
 ' are equal stays fixed, every point is kept within the bounds, and the search stops when the
-' simplex has shrunk to the tolerance or after the evaluation limit.
+' simplex has shrunk to the tolerance or after the evaluation limit. The objective gets the point
+' itself: a value it writes into the point (a tied or held parameter) stays with that point.
 Namespace Global.Microsoft.SolverFoundation.Services
 
     Public Enum NonlinearResult
@@ -68,7 +69,7 @@ Namespace Global.Microsoft.SolverFoundation.Solvers
             Dim evaluations = 0
             Dim evaluate = Function(p As Double()) As Double
                                evaluations += 1
-                               Dim v = f(CType(p.Clone(), Double()))
+                               Dim v = f(p)
                                Return If(Double.IsNaN(v), Double.PositiveInfinity, v)
                            End Function
             Dim clamp = Function(p As Double()) As Double()

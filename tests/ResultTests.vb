@@ -146,7 +146,7 @@ Public Class ResultTests
         End Using
         Dim text = File.ReadAllText(Path.Combine(Folder, "ConfidenceIntervals.txt"))
         ' A line per fitted parameter: model, name, value, lower and upper bound.
-        Dim killingRate = text.Split({vbCrLf, vbLf}, StringSplitOptions.None).First(Function(l) l.StartsWith("SD" & vbTab & "k_k" & vbTab)).Split(vbTab(0))
+        Dim killingRate = text.Split({vbCrLf, vbLf}, StringSplitOptions.None).Last(Function(l) l.StartsWith("SD" & vbTab & "k_k" & vbTab)).Split(vbTab(0))
         Assert.True(CDbl(killingRate(3)) < CDbl(killingRate(2)) AndAlso CDbl(killingRate(2)) < CDbl(killingRate(4)))
         Assert.Contains("Joint Confidence Region", text)
         Assert.Equal(intervals, text.Contains("Survival Probability (α=0.05)"))
@@ -158,6 +158,31 @@ Public Class ResultTests
         Assert.Equal(20, result.ResultChart.Series.Count)
         Assert.Equal(3, result.LCChart.Series.Count)
         Assert.Equal("Calculate", result.CIButton.Text)
+    End Sub
+
+    ''' <summary>The k_k row of the interval summary (value, lower and upper bound) of a run.</summary>
+    Private Function KillingRateInterval(result As ResultForm, refit As Boolean) As Double()
+        Dim run = Path.Combine(Folder, refit.ToString())
+        Directory.CreateDirectory(run)
+        result.FittingLLCheckbox.Checked = refit
+        RememberMyLastPath = run
+        Using answers As New DialogAnswers("")
+            result.CIButton.PerformClick()
+        End Using
+        Dim row = File.ReadAllLines(Path.Combine(run, "ConfidenceIntervals.txt")).Last(Function(l) l.StartsWith("SD" & vbTab & "k_k" & vbTab))
+        Return row.Split(vbTab(0)).Skip(2).Select(Function(v) CDbl(v)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub RefittingHoldsTheProfiledParameterSoItsIntervalContainsTheUnrefittedOne()
+        Dim result = Calibrated(fitted:={2, 8})
+        Dim unrefitted = KillingRateInterval(result, False)
+        Dim refitted = KillingRateInterval(result, True)
+        ' Refitting h_b can only lower the objective at a tested k_k, and the profile still
+        ' crosses the critical value inside the fit grid's bounds.
+        Dim grid = Forms.CaliValiForm.FitDataGrid
+        Assert.InRange(refitted(1), CDbl(grid.Item(3, 2).Value) + 0.000001, unrefitted(1) * 1.001)
+        Assert.InRange(refitted(2), unrefitted(2) * 0.999, CDbl(grid.Item(4, 2).Value) - 0.000001)
     End Sub
 
     <Fact>

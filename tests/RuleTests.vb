@@ -35,8 +35,8 @@ Public Class RuleTests
     Public Sub GutsITSurvivalIsTheShareAboveTheThresholdDistribution()
         Dim model As New GUTS_IT("", "", 0.5, 0.5, 5, 3, 0.01, "")
         Dim internal = 8 * (1 - Math.Exp(-0.5 * 4))
-        ' hb acts up to the start of the last step.
-        Dim expected = (1 - 1 / (1 + (internal / 5) ^ -3)) * Math.Exp(-0.01 * (4 - 1 / 24))
+        ' hb acts up to the row's own time, as in GUTS-SD.
+        Dim expected = (1 - 1 / (1 + (internal / 5) ^ -3)) * Math.Exp(-0.01 * 4)
         Assert.Equal(expected, Day4(model, 8, True), 6)
         Assert.Equal(expected, Day4(model, 8, False), 2)
     End Sub
