@@ -243,6 +243,7 @@ Partial Class PredictionResultForm
         Me.ReportRTB.Size = New System.Drawing.Size(1002, 600)
         Me.ReportRTB.TabIndex = 73
         Me.ReportRTB.Text = ""
+        Me.ReportRTB.WordWrap = False
         '
         'ToolStrip1
         '

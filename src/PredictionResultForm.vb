@@ -288,7 +288,7 @@ Public Class PredictionResultForm
             Next
             SaveAllfileName = SaveAllFileDialog.SelectedPath & "\PredictionReport.txt"
             ' Saves the report text as displayed rather than generating a new one.
-            ReportRTB.SaveFile(SaveAllfileName, RichTextBoxStreamType.PlainText)
+            File.WriteAllText(SaveAllfileName, ReportRTB.Text)
             SaveAllfileName = SaveAllFileDialog.SelectedPath & "\LC50.jpeg"
             ' Saves LCChart as it stands, without a curve when LC50 was not calculated.
             SaveChart(LCChart, SaveAllfileName)

@@ -377,9 +377,9 @@ Partial Public Class ResultForm
 
         If ReportSpeichernUnterDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             If Calibration Then
-                ReportRTB.SaveFile(ReportSpeichernUnterDialog.FileName, RichTextBoxStreamType.PlainText)
+                File.WriteAllText(ReportSpeichernUnterDialog.FileName, ReportRTB.Text)
             Else
-                ReportRTB.SaveFile(ReportSpeichernUnterDialog.FileName, RichTextBoxStreamType.PlainText)
+                File.WriteAllText(ReportSpeichernUnterDialog.FileName, ReportRTB.Text)
             End If
             ' Opens the saved report with the program associated with .txt files.
             OpenWithDesktopProgram(Path.GetFullPath(ReportSpeichernUnterDialog.FileName))

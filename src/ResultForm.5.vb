@@ -133,9 +133,9 @@ Partial Public Class ResultForm
             Else
                 SaveInTheDirectoryName = FolderBrowserDialog.SelectedPath & "\" & "ValidationReport.txt"
             End If
-            ' PlainText drops the formatting of the report. The file name depends on whether this
-            ' is a calibration or a validation.
-            ReportRTB.SaveFile(SaveInTheDirectoryName, RichTextBoxStreamType.PlainText)
+            ' The report's text as shown, line for line. The file name depends on whether this is
+            ' a calibration or a validation.
+            IO.File.WriteAllText(SaveInTheDirectoryName, ReportRTB.Text)
 
 
             'saves the LC50 Diagramm

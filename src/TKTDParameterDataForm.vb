@@ -125,8 +125,17 @@ Public Class TKTDParameterDataForm
             myAdapter = New SQLiteDataAdapter("SELECT rowid, Substance, Species, k_in_SD, k_out_SD, k_k_SD, z_SD, k_in_IT, k_out_IT, alpha_IT, beta_IT, h_b_IT_SD, Date, Comment FROM TKTDDatenbank", myConnection)
             myCommandBuilder = New SQLiteCommandBuilder(myAdapter)
 
-            ' Commits a pending cell edit so Update includes it.
+            ' Ends a cell edit still open in the grid (under Mono a button click does not) and
+            ' commits it, so Update includes it.
+            DataGridView1.EndEdit()
             myBindingSource.EndEdit()
+            ' Rows that Mono's grid keeps from its new-row line hold no value and are not saved;
+            ' the grid, which would still show them, is then redrawn from the table.
+            Dim emptyRows = myData.Select().Where(Function(row) row.ItemArray.All(Function(v) Convert.ToString(v) = "")).ToList()
+            For Each row In emptyRows
+                myData.Rows.Remove(row)
+            Next
+            If emptyRows.Count > 0 Then myBindingSource.ResetBindings(False)
             myAdapter.Update(myData)
 
             MsgBox("saved changes")

@@ -170,14 +170,25 @@ Public Class CalibrationTests
         Forms.ResultForm.InsertButton.PerformClick()
         Dim save = Forms.TKTDParameterDataForm
         ' The fitted set is the new third row, after the two example sets.
-        Assert.Equal(calisol(4), CDbl(save.DataGridView1.Item(5, 2).Value), 6)
+        Dim grid = save.DataGridView1
+        Assert.Equal(calisol(4), CDbl(grid.Item(5, 2).Value), 6)
+        ' The substance typed and ended with Return (into the new-row line), the species still in
+        ' edit when Save changes is clicked.
+        For Each edit In {New With {.Column = 1, .Text = "Typed substance", .Key = Keys.Enter}, New With {.Column = 2, .Text = "Typed species", .Key = Keys.None}}
+            grid.CurrentCell = grid.Item(edit.Column, 2)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = edit.Text
+            If edit.Key = Keys.Enter Then GetType(DataGridView).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {Keys.Enter})
+        Next
         Using answers As New DialogAnswers()
             save.SaveButton.PerformClick()
             Assert.Equal({"saved changes"}, answers.Messages)
         End Using
+        Assert.Equal(Drawing.Color.Black, grid.Item(1, grid.RowCount - 2).Style.ForeColor)
         cali.Button1.PerformClick()
         Dim sets = Forms.TKTDDataEinlesenForm
         Assert.Equal(3, sets.ParametersListView.Items.Count)
+        Assert.Equal({"Typed substance", "Typed species"}, {sets.ParametersListView.Items(2).SubItems(1).Text, sets.ParametersListView.Items(2).SubItems(2).Text})
         Assert.Equal(calisol(4), CDbl(sets.ParametersListView.Items(2).SubItems(5).Text), 6)
     End Sub
 End Class

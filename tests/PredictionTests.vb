@@ -92,6 +92,15 @@ Public Class PredictionTests
     End Sub
 
     <Fact>
+    Public Sub ReportTabOfADefaultPredictionShowsWithinAMinute()
+        Dim result = Predicted("5", 485)
+        Dim watch = Stopwatch.StartNew()
+        result.TabControl1.SelectedIndex = 2
+        Application.DoEvents()
+        Assert.True(watch.Elapsed.TotalSeconds < 60)
+    End Sub
+
+    <Fact>
     Public Sub ResultScreenChartsReportSaveCopyPrintAndBack()
         Dim result = Predicted("6", 4)
         For chart = 0 To result.DiagrammComboBox.Items.Count - 1
@@ -111,7 +120,7 @@ Public Class PredictionTests
         End Using
         Assert.True(File.Exists(Path.Combine(Folder, "SurvivalProbability.jpeg")))
         Assert.True(File.Exists(Path.Combine(Folder, "LC50.jpeg")))
-        Assert.Contains("TKTD: Calculation Results", File.ReadAllText(Path.Combine(Folder, "PredictionReport.txt")))
+        Assert.Equal(result.ReportRTB.Text, File.ReadAllText(Path.Combine(Folder, "PredictionReport.txt")))
         Dim reportFile = Path.Combine(Folder, "Report.txt")
         Using answers As New DialogAnswers(reportFile)
             result.ReportButton.PerformClick()

@@ -100,7 +100,8 @@ Public Class ResultTests
         Assert.Contains("StatisticsSurvivalProbability_Study1.txt", files)
         Assert.Contains("Chi-Quadrat", File.ReadAllText(Path.Combine(Folder, "StatisticsSurvivalNumber_Study1.txt")))
         Assert.Contains("Study 1 - Conc 4", File.ReadAllText(Path.Combine(Folder, "StatisticsDetailsSurvivalNumber.txt")))
-        Assert.Contains("GUTS: Calibration Results", File.ReadAllText(Path.Combine(Folder, "CalibrationReport.txt")))
+        ' The report as on the Report tab, line for line and with its µ.
+        Assert.Equal(result.ReportRTB.Text, File.ReadAllText(Path.Combine(Folder, "CalibrationReport.txt")))
     End Sub
 
     <Fact>
@@ -127,7 +128,8 @@ Public Class ResultTests
             ' Mono 6.8 refuses to hand a document to the desktop once it is saved.
             Assert.Equal({"Access denied" & vbNewLine & file}, answers.Messages)
         End Using
-        Assert.Contains("GUTS: Calibration Results", IO.File.ReadAllText(file))
+        Assert.Equal(result.ReportRTB.Text, IO.File.ReadAllText(file))
+        Assert.Contains("µg/L", result.ReportRTB.Text)
     End Sub
 
     ''' <summary>Profile likelihood without refitting, with the prediction and LC50 intervals, and
