@@ -91,13 +91,26 @@ Public Class PredictionTests
         Assert.Equal(4.0, exposure(24).YValue / exposure(72).YValue, 6)
     End Sub
 
-    <Fact>
-    Public Sub ReportTabOfADefaultPredictionShowsWithinAMinute()
-        Dim result = Predicted("5", 485)
+    ''' <summary>Seconds from choosing the Report tab of a constant prediction until it is shown.</summary>
+    Private Function ReportTabSeconds(days As Integer) As Double
+        Dim result = Predicted("5", days)
         Dim watch = Stopwatch.StartNew()
         result.TabControl1.SelectedIndex = 2
         Application.DoEvents()
-        Assert.True(watch.Elapsed.TotalSeconds < 60)
+        Dim seconds = watch.Elapsed.TotalSeconds
+        CloseForms()
+        Return seconds
+    End Function
+
+    ''' <summary>
+    ''' Four times the days take less than eight times as long: the report's layout grows
+    ''' linearly with its lines (quadratic layout would take about sixteen times as long).
+    ''' </summary>
+    <Fact>
+    Public Sub ReportTabTimeGrowsLinearlyWithThePredictionsDays()
+        Dim shorter = ReportTabSeconds(60)
+        Dim longer = ReportTabSeconds(240)
+        Assert.True(longer < 8 * shorter, $"60 days: {shorter:F1} s, 240 days: {longer:F1} s")
     End Sub
 
     <Fact>
