@@ -139,22 +139,17 @@ Public Class ResultTests
     <InlineData(True, False)>
     Public Sub ConfidenceIntervalsAreWrittenAndDrawn(refit As Boolean, intervals As Boolean)
         Dim result = Calibrated(fitted:={2})
-        result.FittingLLCheckbox.Checked = refit
         result.CIModelPredCheckBox.Checked = intervals
         result.LC50CheckBox.Checked = intervals
-        RememberMyLastPath = Folder
-        Using answers As New DialogAnswers("")
-            result.CIButton.PerformClick()
-        End Using
-        Dim text = File.ReadAllText(Path.Combine(Folder, "ConfidenceIntervals.txt"))
-        ' A line per fitted parameter: model, name, value, lower and upper bound.
-        Dim killingRate = text.Split({vbCrLf, vbLf}, StringSplitOptions.None).Last(Function(l) l.StartsWith("SD" & vbTab & "k_k" & vbTab)).Split(vbTab(0))
-        Assert.True(CDbl(killingRate(3)) < CDbl(killingRate(2)) AndAlso CDbl(killingRate(2)) < CDbl(killingRate(4)))
+        Dim killingRate = KillingRateInterval(result, refit)
+        Assert.True(killingRate(1) < killingRate(0) AndAlso killingRate(0) < killingRate(2))
+        Dim run = Path.Combine(Folder, refit.ToString())
+        Dim text = File.ReadAllText(Path.Combine(run, "ConfidenceIntervals.txt"))
         Assert.Contains("Joint Confidence Region", text)
         Assert.Equal(intervals, text.Contains("Survival Probability (α=0.05)"))
         Assert.Equal(intervals, text.Contains("LC50 (α=0.05)"))
-        Assert.True(File.Exists(Path.Combine(Folder, "SurvivalProbability_CI.jpeg")))
-        Assert.True(File.Exists(Path.Combine(Folder, "LC50Chart_CI.jpeg")))
+        Assert.True(File.Exists(Path.Combine(run, "SurvivalProbability_CI.jpeg")))
+        Assert.True(File.Exists(Path.Combine(run, "LC50Chart_CI.jpeg")))
         ' The bands: lower and upper series after the model lines and the measured points.
         Assert.True(result.CICheckBox.Visible AndAlso result.CICheckBox.Checked)
         Assert.Equal(20, result.ResultChart.Series.Count)
