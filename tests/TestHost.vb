@@ -63,6 +63,9 @@ Public Class DialogAnswers
 
     Public Sub New(ParamArray answers() As String)
         Me.Answers = New Queue(Of String)(answers)
+        ' Mono's file dialog falls back to the desktop folder when its last folder is gone, and
+        ' while that folder is missing it answers every typed path with "... does not exist".
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         AddHandler Ticker.Tick, AddressOf Answer
         Ticker.Start()
     End Sub
@@ -72,20 +75,29 @@ Public Class DialogAnswers
     End Function
 
     Private Sub Answer(sender As Object, e As EventArgs)
-        For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+        Dim dialogs = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+        ' A message box first, as a user would: a dialog's button can open one over the dialog.
+        Dim boxes = dialogs.Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+        For Each dialog In If(boxes.Any(), boxes, dialogs)
             Dim buttons = Find(Of Button)(dialog).ToList()
             If dialog.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog)))
-                buttons.First().PerformClick()
+                Click(buttons.First())
             ElseIf Answers.Count > 0 Then
                 Dim path = Answers.Dequeue()
                 Dim fileName = Find(Of ComboBox)(dialog).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                 If fileName IsNot Nothing AndAlso path <> "" Then fileName.Text = path
-                buttons.First(Function(b) {"Open", "Save", "OK"}.Contains(b.Text)).PerformClick()
+                Click(buttons.First(Function(b) {"Open", "Save", "OK"}.Contains(b.Text)))
             Else
-                buttons.First(Function(b) b.Text = "Cancel").PerformClick()
+                Click(buttons.First(Function(b) b.Text = "Cancel"))
             End If
         Next
+    End Sub
+
+    ''' <summary>Clicks once this tick is over: the timer ticks no more while a tick runs, so a
+    ''' box that the click opens would otherwise wait for an answer for ever.</summary>
+    Private Shared Sub Click(button As Button)
+        button.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
