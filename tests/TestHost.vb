@@ -61,11 +61,16 @@ Public Class DialogAnswers
     Private ReadOnly Answers As Queue(Of String)
     Private ReadOnly Ticker As New Timer With {.Interval = 200}
 
+    ''' <summary>
+    ''' Mono's file dialog falls back to the desktop folder when its last folder is gone, and
+    ''' while that folder is missing it answers every typed path with "... does not exist".
+    ''' </summary>
+    Shared Sub New()
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
+    End Sub
+
     Public Sub New(ParamArray answers() As String)
         Me.Answers = New Queue(Of String)(answers)
-        ' Mono's file dialog falls back to the desktop folder when its last folder is gone, and
-        ' while that folder is missing it answers every typed path with "... does not exist".
-        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         AddHandler Ticker.Tick, AddressOf Answer
         Ticker.Start()
     End Sub
