@@ -8,12 +8,12 @@ Partial Public Class CaliValiForm
 
     Private Sub AddStudyButton_Click(sender As Object, e As EventArgs) Handles AddStudyButton.Click    'Bei Knopfdruck wird eine neue Studie hinzugefügt. Dafür wird ein OpenFileDialog geöffnet, um die Daten einzugeben
 
-        Dim ExcelObj As New Microsoft.Office.Interop.Excel.Application
         Dim OpenFileDialog As New System.Windows.Forms.OpenFileDialog()
         OpenFileDialog.Filter = "Excel files (*.xlsx)|*.xlsx|CSV Files (*.csv)|*.csv|XLS Files (*.xls)|*xls"
         ' On Cancel nothing is changed.
         Dim OpenFileDialogResult As Boolean = OpenFileDialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
         If OpenFileDialogResult Then
+            Dim ExcelObj As New Microsoft.Office.Interop.Excel.Application
 
             'Wenn die Eingabe korrekt war, wird die Anzahl der Studien erhöht, eine neue Studie erstellt und die Studynamen aus der Eingabedatei in die Studystudie geladen
             NumberStudies = NumberStudies + 1
@@ -99,6 +99,10 @@ Partial Public Class CaliValiForm
                 NewStudy.MeasuredTime = MeasuredTimeArray
             Catch ex As Exception
                 MessageBox.Show(ex.ToString)
+                ' The study is not kept: its count and its list row, if it got one, are taken back.
+                NumberStudies = NumberStudies - 1
+                If StudyNameListView.Items.Count > NumberStudies Then StudyNameListView.Items.RemoveAt(NumberStudies)
+                Exit Sub
             Finally
                 ' This runs whether reading succeeded or failed. The workbook is closed without
                 ' saving and Excel is quit in both cases.

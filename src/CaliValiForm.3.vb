@@ -328,12 +328,11 @@ Partial Public Class CaliValiForm
             End If
         Next
 
-        If NumInitialsTextBox.Text = "" Then
+        If Not IsNumeric(NumInitialsTextBox.Text) Then
             NumInitialsTextBox.Text = "10"
         End If
 
-        ' Non-numeric text makes this implicit conversion throw. An empty box has already fallen
-        ' back to 10 above.
+        ' An empty or non-numeric box has already fallen back to 10 above.
         Dim NumInitials As Integer = NumInitialsTextBox.Text
         Dim n As Integer = TKDataGrid.RowCount
         ' VB array bounds are inclusive, so this has NumInitials + 1 rows and n + 1 columns.

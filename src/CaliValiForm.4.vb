@@ -69,13 +69,13 @@ Partial Public Class CaliValiForm
             For treatment = 1 To study.NumberTreatments - 1
                 concentrations(0, CInt(treatment)) = study.ExtKonzData(0, treatment)
                 times(0) = study.MeasuredTime(0)
-                ' count restarts for every treatment, and times is rewritten each pass, so all
-                ' treatments share the time points kept for the last treatment.
+                ' count restarts for every treatment, and every treatment keeps the same time points,
+                ' so all of them share times.
                 count = 0
                 For timePoint = 1 To study.NumberTimePoints - 1
-                    ' Only non-negative concentrations after the first time point are kept. Time
-                    ' point 0 is always kept.
-                    If study.ExtKonzData(timePoint, treatment) >= 0 Then
+                    ' Only time points after the first where no treatment's concentration is
+                    ' negative are kept. Time point 0 is always kept.
+                    If Enumerable.Range(1, study.NumberTreatments - 1).All(Function(t) study.ExtKonzData(timePoint, t) >= 0) Then
                         count = count + 1
                         concentrations(count, CInt(treatment)) = study.ExtKonzData(timePoint, treatment)
                         times(count) = study.MeasuredTime(timePoint)

@@ -66,7 +66,7 @@ Partial Public Class CaliValiForm
                     Calculated(i) = ResultMatrix(CInt(24 * TimeData(i)), 4, Treatmentnumber)
                 Next i
 
-                Statisticsobject = New Statisics(Survivaldata, Observed, totalnumberrows)
+                Statisticsobject = New Statisics(Survivaldata, Observed, totalnumberrows + 1)
                 Statisticsobject.TimeData = TimeData
 
                 'If the user has selected any value, it is checked here
@@ -92,7 +92,7 @@ Partial Public Class CaliValiForm
                     OFunctionvalue = OFunctionvalue + Statisticsobject.NormalLogLikelihood(Statisticsobject.Observed, Statisticsobject.Calculated, Statisticsobject.Number)
                 End If
                 If ObjCheckedListBox.GetItemChecked(8) Then
-                    OFunctionvalue = OFunctionvalue + Statisticsobject.MultinomialLogLikelihood(Statisticsobject.Observed, Calculated, Statisticsobject.Number)
+                    OFunctionvalue = OFunctionvalue + Statisticsobject.MultinomialLogLikelihood(Statisticsobject.Observed, Calculated, totalnumberrows)
                 End If
                 If ObjCheckedListBox.GetItemChecked(9) Then
                     OFunctionvalue = OFunctionvalue + Statisticsobject.ChiSquareModelError(numparam)

@@ -78,6 +78,7 @@ Partial Public Class CaliValiForm
             For k = 1 To Studys(StudyComboBox2.SelectedIndex + 1).NumberTreatments - 1
                 If Studys(StudyComboBox2.SelectedIndex + 1).SurvivalNumberData(0, k) > 0 Then
                     Timezaehler = Timezaehler + 1
+                    MaximumTK(Timezaehler - 1) = MaximumTK(k - 1)
                     ' Fraction dead by the last time point, e.g. 20 animals at start and 5 at the
                     ' end give 1 - 5/20 = 0.75.
                     BinaryFitErgebnis(Timezaehler - 1) = 1 - (Studys(StudyComboBox2.SelectedIndex + 1).SurvivalNumberData(Studys(StudyComboBox2.SelectedIndex + 1).NumberTimePoints - 1, k)) / (Studys(StudyComboBox2.SelectedIndex + 1).SurvivalNumberData(0, k))

@@ -176,7 +176,7 @@ Public Class GUTS_IT
                 If ExactSolution Then LocalError = 0 : LocalErrorExt = 0
 
                 ' Rejection doubles the sub-steps and repeats this step by rewinding cnt.
-                If (LocalError > Change) Or ((LocalErrorExt > localerrorbound) And (ExponentStepsize < 10000)) Then
+                If ((LocalError > Change) Or (LocalErrorExt > localerrorbound)) And (ExponentStepsize < 10000) Then
                     ExponentStepsize = 2 * ExponentStepsize
                     If cnt Mod ReturnFormat = 0 Then ReturnFormatcouner -= 1
                     cnt -= 1

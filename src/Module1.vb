@@ -1228,8 +1228,8 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Rejection sampling of a normal density with candidates taken from Rnd(), so every result
-    ''' lies in [0, 1) whatever the mean.
+    ''' Rejection sampling of a normal density with candidates taken uniformly from lower to upper,
+    ''' so every result lies within the bounds.
     ''' </summary>
     Public Function Rnd_Gauss(ByVal Erwartungswert As Double, Varianz As Double, lower As Double, upper As Double) As Double
         Dim Xtest As Double
@@ -1240,7 +1240,7 @@ Module Module1
         Marker = True
 
         Do Until Marker = False
-            Xtest = Rnd()
+            Xtest = Uniform(upper, lower)
             Ytest = Rnd()
             FXtest = (Math.Sqrt(2 * Math.PI * Varianz)) ^ (-1) * Math.Exp(-1 * ((Xtest - Erwartungswert) ^ 2 / (2 * Varianz)))
             If Ytest < FXtest Then
@@ -1316,20 +1316,20 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Row q of every column is drawn inside the stratum [q / n, (q + 1) / n) and scaled to
-    ''' [Lowers, Uppers). With n = 4, q = 2 and bounds 1 and 5, the value lies in [3, 4). Strata
-    ''' follow the same row order in every column, and row NumofIterations and column dimension stay
-    ''' 0.
+    ''' Each column takes every stratum [s / n, (s + 1) / n) once, in its own random order, and
+    ''' scales it to [Lowers, Uppers). With n = 4, stratum 2 and bounds 1 and 5, the value lies in
+    ''' [3, 4). Row NumofIterations and column dimension stay 0.
     ''' </summary>
     Function LatinHyperCube(ByVal Intitials() As Double, Lowers() As Double, Uppers() As Double, ByVal dimension As Integer, ByVal NumofIterations As Integer) As Double(,)
         Dim Druckpunkt(NumofIterations, dimension) As Double
         Dim Druckpunkterng(NumofIterations, dimension) As Double
         Dim x As Double = 0.0
         Dim w As Double = 1.0 / NumofIterations
+        Dim Strata = Enumerable.Range(0, dimension).Select(Function(r) Enumerable.Range(0, NumofIterations).OrderBy(Function(s) Rnd()).ToArray()).ToArray()
 
         For q = 0 To NumofIterations - 1
             For r = 0 To dimension - 1
-                x = q * w
+                x = Strata(r)(q) * w
                 Druckpunkt(q, r) = x + Rnd() * w
                 Druckpunkterng(q, r) = Druckpunkt(q, r) * (Uppers(r) - Lowers(r)) + Lowers(r)
             Next

@@ -20,6 +20,10 @@ Public Class PredictionForm
     ''' constant one.
     ''' </summary>
     Private Cextvariable As Boolean = False
+    ''' <summary>
+    ''' The concentrations read from the file, one line per entry, kept unscaled for every Start.
+    ''' </summary>
+    Private txtValues() As Double
     Private Sub PredictionForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'INITALIZATION
         'loading Table TK Parameter from local database on Start**********************************************
@@ -194,6 +198,11 @@ Public Class PredictionForm
             extConcMatrix(2, 1) = CDbl(extConcTextBox.Text)
             ' The exposure factor scales these three rows.
             Werte = 2
+        Else
+            ' The file's series is taken afresh, so the exposure factor scales it only once.
+            For i As Integer = 0 To Werte Step 1
+                extConcMatrix(i, 1) = txtValues(i + 1)
+            Next
         End If
 
         If ExposureFactorCheckBox.Checked Then
@@ -203,7 +212,7 @@ Public Class PredictionForm
             Else
                 tempFactor = CDbl(ExpFactorTextBox.Text)
 
-                ' Multiplies the stored concentrations in place, from row 0 through row Werte
+                ' Multiplies the concentrations set above in place, from row 0 through row Werte
                 ' inclusive.
                 For i = 0 To Werte Step 1
                     extConcMatrix(i, 1) = tempFactor * extConcMatrix(i, 1)
@@ -252,6 +261,8 @@ Public Class PredictionForm
 
     Private Sub ChooseInputFileButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChooseInputFileButton.Click
         txtDateiInput()
+        ' Cancelled before any file was chosen: nothing to show.
+        If dateiname Is Nothing Then Exit Sub
         Dim tempfilename As String
         Dim buffer As System.Text.StringBuilder
         Dim splitstring As String()
@@ -269,7 +280,7 @@ Public Class PredictionForm
         odlg.FilterIndex = 2
         If odlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             dateiname = odlg.FileName
-            Dim txtValues(100000) As Double
+            ReDim txtValues(100000)
             Dim dateistrom As New FileStream(dateiname, FileMode.Open)
             Dim dateiinput As New StreamReader(dateistrom)
 

@@ -460,10 +460,10 @@ Public Class PredictionResultForm
             Next i
 
             If PredictionForm.GUTS_SDRadioButton.Checked = True Then
-                Dim KalibrierMitGutsSD As New GUTS_SD(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, PredictionForm.TKDataGrid.Item(2, 0).Value, PredictionForm.TKDataGrid.Item(2, 1).Value, PredictionForm.TKDataGrid.Item(2, 2).Value, PredictionForm.TKDataGrid.Item(2, 3).Value, PredictionForm.TKDataGrid.Item(2, 8).Value, PredictionForm.ReferenceTextBox.Text)
+                Dim KalibrierMitGutsSD As New GUTS_SD(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, Modelparameter(0), Modelparameter(1), Modelparameter(2), Modelparameter(3), Modelparameter(8), PredictionForm.ReferenceTextBox.Text)
                 SimulationMatrix = KalibrierMitGutsSD.Run(1 / 24, days, OptimiseTK, time, IntConzPlus, LinInt, 0.1, 0.001, 1)
             Else
-                Dim KalibrierMitGutsIT As New GUTS_IT(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, PredictionForm.TKDataGrid.Item(2, 4).Value, PredictionForm.TKDataGrid.Item(2, 5).Value, PredictionForm.TKDataGrid.Item(2, 6).Value, PredictionForm.TKDataGrid.Item(2, 7).Value, PredictionForm.TKDataGrid.Item(2, 8).Value, PredictionForm.ReferenceTextBox.Text)
+                Dim KalibrierMitGutsIT As New GUTS_IT(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, Modelparameter(4), Modelparameter(5), Modelparameter(6), Modelparameter(7), Modelparameter(8), PredictionForm.ReferenceTextBox.Text)
                 SimulationMatrix = KalibrierMitGutsIT.Run(1 / 24, days, OptimiseTK, time, IntConzPlus, LinInt, 0.1, 0.001, 1)
             End If
 
@@ -489,10 +489,10 @@ Public Class PredictionResultForm
             Next i
 
             If PredictionForm.GUTS_SDRadioButton.Checked = True Then
-                Dim KalibrierMitGutsSD As New GUTS_SD(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, PredictionForm.TKDataGrid.Item(2, 0).Value, PredictionForm.TKDataGrid.Item(2, 1).Value, PredictionForm.TKDataGrid.Item(2, 2).Value, PredictionForm.TKDataGrid.Item(2, 3).Value, PredictionForm.TKDataGrid.Item(2, 8).Value, PredictionForm.ReferenceTextBox.Text)
+                Dim KalibrierMitGutsSD As New GUTS_SD(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, Modelparameter(0), Modelparameter(1), Modelparameter(2), Modelparameter(3), Modelparameter(8), PredictionForm.ReferenceTextBox.Text)
                 SimulationMatrix = KalibrierMitGutsSD.Run(1 / 24, days, OptimiseTK, time, IntConzMinus, LinInt, 0.1, 0.001, 1)
             Else
-                Dim KalibrierMitGutsIT As New GUTS_IT(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, PredictionForm.TKDataGrid.Item(2, 4).Value, PredictionForm.TKDataGrid.Item(2, 5).Value, PredictionForm.TKDataGrid.Item(2, 6).Value, PredictionForm.TKDataGrid.Item(2, 7).Value, PredictionForm.TKDataGrid.Item(2, 8).Value, PredictionForm.ReferenceTextBox.Text)
+                Dim KalibrierMitGutsIT As New GUTS_IT(PredictionForm.SubstanceTextBox.Text, PredictionForm.SpeciesTextBox.Text, Modelparameter(4), Modelparameter(5), Modelparameter(6), Modelparameter(7), Modelparameter(8), PredictionForm.ReferenceTextBox.Text)
                 SimulationMatrix = KalibrierMitGutsIT.Run(1 / 24, days, OptimiseTK, time, IntConzMinus, LinInt, 0.1, 0.001, 1)
             End If
 

@@ -60,7 +60,7 @@ Partial Public Class ResultForm
                 Next
             End If
         End If
-        ReportRTB.Text = String.Format(CaliValiForm.ReportTextBox.Text)
+        ReportRTB.Text = CaliValiForm.ReportTextBox.Text
         DrawPredictedMeasuredChart(Studys(1))
         SDataComboBox.SelectedIndex = 0
         StudyNameTextBox.Text = Studys(1).Name

@@ -149,7 +149,7 @@ Partial Public Class ResultForm
                 NumberData = Studys(jj).NumberTimePoints - index - 1
 
                 'Calculation of Statistic Function
-                Dim StatA As New Statisics(MSurvData, CalSurvData, NumberData)
+                Dim StatA As New Statisics(MSurvData, CalSurvData, NumberData + 1)
 
                 'Observed and calulated survival probability for export
                 If SDataComboBox.SelectedIndex = 1 Then
@@ -175,7 +175,7 @@ Partial Public Class ResultForm
                 StatisticResultArray(7, cc, jj) = StatA.ScaledTotalError
                 ' Counts and predicted probabilities are always used here, whatever the combo box
                 ' selection, and the result is negated.
-                StatisticResultArray(8, cc, jj) = (-StatA.MultinomialLogLikelihood(MSurvData, CalSurvData1, StatA.Number))
+                StatisticResultArray(8, cc, jj) = (-StatA.MultinomialLogLikelihood(MSurvData, CalSurvData1, NumberData))
 
                 'Data to export
                 StatisticData = StatisticData.Append(StatA.DataToString)

@@ -333,7 +333,7 @@ Partial Public Class ResultForm
                             ' In the no-crossing case the row of the lower end is stored at step
                             ' a, and Vektor holds its statistic f + Chi_crit. This way the
                             ' joint-region listing can still pick it up.
-                            For l As Integer = 0 To totalNumberofParam
+                            For l As Integer = 0 To totalNumberofParam + 2
                                 PosteriorArray(l, a, parameterzaehler, 0) = PosteriorUntereGrenzen(l, parameterzaehler)
                             Next
                             PL(parameterzaehler, 0) = a
@@ -549,7 +549,7 @@ Partial Public Class ResultForm
                             Vektor(a, parameterzaehler, 1) = LLmcmcB + chicrittwoside
                             ' The row of the upper end is stored at step a together with its
                             ' statistic LLmcmcB + Chi_crit.
-                            For l As Integer = 0 To totalNumberofParam
+                            For l As Integer = 0 To totalNumberofParam + 2
                                 PosteriorArray(l, a, parameterzaehler, 1) = PosteriorObereGrenzen(l, parameterzaehler)
                             Next
 

@@ -98,9 +98,9 @@ Partial Public Class ResultForm
                 ReDim ObjFuncXarray(breite)
                 ReDim zweitesprofilikelihood(breite)
 
-                Startwerte(k) = UntereGrenzen(k)
-                ' The value is raised before each evaluation, so the first point is the lower
-                ' bound plus 0.01, not the bound itself.
+                Startwerte(k) = UntereGrenzen(k) - dparam / i
+                ' The value is raised before each evaluation, so it starts one step below the lower
+                ' bound: the points run from the lower to the upper bound.
                 For pointer = 0 To breite
 
                     Startwerte(k) = Startwerte(k) + (dparam / i)

@@ -119,7 +119,7 @@ Public Class Statisics
 
         For i = 0 To NumberData - 1
             ' A zero quadratic deviation (exact fit) makes Log return negative infinity.
-            NormalLogLikelihoodValue += NumberData / 2 * Math.Log(QuadraticDeviation(Data1, Data2, NumberData))
+            NormalLogLikelihoodValue = NumberData / 2 * Math.Log(QuadraticDeviation(Data1, Data2, NumberData))
         Next
 
         Return NormalLogLikelihoodValue
@@ -142,11 +142,10 @@ Public Class Statisics
     End Function
 
     ''' <summary>
-    ''' Integer product: 13! exceeds Int32, so n above 12 throws OverflowException; n of zero or
-    ''' below returns 1.
+    ''' Product in Double, so counts above 12 do not overflow; n of zero or below returns 1.
     ''' </summary>
-    Private Function Fakultät(ByVal n As Integer) As Integer
-        Dim ReturnValue As Integer = 1
+    Private Function Fakultät(ByVal n As Integer) As Double
+        Dim ReturnValue As Double = 1
         For i = 1 To n
             ReturnValue *= i
         Next
@@ -160,9 +159,8 @@ Public Class Statisics
         ' Poisson distribution function for dead animals
         Dim PartPoissionDistrution As Double = 1
         For i = 1 To NumberData - 1
-            ' CInt rounds counts to the nearest integer, and any count above 12 overflows
-            ' Fakultät.
-            PartPoissionDistrution *= Fakultät(CInt(ObservedNumber(0))) * (CalculatedProbability(i - 1) - CalculatedProbability(i)) ^ (ObservedNumber(i - 1) - ObservedNumber(i)) / Fakultät(CInt(ObservedNumber(i - 1) - ObservedNumber(i)))
+            ' CInt rounds counts to the nearest integer.
+            PartPoissionDistrution *= (CalculatedProbability(i - 1) - CalculatedProbability(i)) ^ (ObservedNumber(i - 1) - ObservedNumber(i)) / Fakultät(CInt(ObservedNumber(i - 1) - ObservedNumber(i)))
         Next
         PartPoissionDistrution *= Fakultät(CInt(ObservedNumber(0))) * (CalculatedProbability(NumberData - 1)) ^ (ObservedNumber(NumberData - 1)) / Fakultät(CInt(ObservedNumber(NumberData - 1)))
         ' The product is negated, so a higher likelihood yields a smaller return value.
@@ -249,7 +247,7 @@ Public Class Statisics
     Function TotalSumSquares(ByVal Data() As Double, ByVal NumberData As Integer) As Double
         Dim TotalSumSquareValue As Double = 0
 
-        For i = 0 To NumberValue - 1
+        For i = 0 To NumberData - 1
             TotalSumSquareValue += (Data(i) - Mean(Data, NumberData)) ^ 2
         Next
 
@@ -408,9 +406,8 @@ Public Class Statisics
         GoodnessOfFitStringBuilder.AppendLine()
         GoodnessOfFitStringBuilder.AppendLine("#" + vbTab + "Time" + vbTab + "Observation" + vbTab + "Calculation")
 
-        ' The loop runs to NumberValue inclusive, so all three arrays need NumberValue + 1
-        ' entries.
-        For i As Integer = 0 To NumberValue
+        ' One line for each of the NumberValue entries.
+        For i As Integer = 0 To NumberValue - 1
             GoodnessOfFitStringBuilder.AppendLine((i + 1).ToString + vbTab + TimeDataValue(i).ToString + vbTab + ObservedValue(i).ToString + vbTab + CalculatedValue(i).ToString("0.000"))
         Next
 
@@ -428,10 +425,10 @@ Public Class Statisics
 
     Function KaplanMaierSurivalRate(ByVal a As Integer, ByVal b As Integer, ByVal TimePointData() As Double, ByVal Data As Double()) As Object
         Dim KaplanMaier As Double = 1
-        ' Every factor is relative to Data(0), for indices a to b inclusive; e.g. 10, 8, 5 with a
-        ' = 1, b = 2 give 0.8 × 0.5 = 0.4.
+        ' Each factor is the survival over one interval, for indices a to b inclusive; e.g. 10, 8,
+        ' 5 with a = 1, b = 2 give 0.8 × 0.625 = 0.5.
         For i = a To b
-            KaplanMaier *= Data(i) / Data(0)
+            KaplanMaier *= Data(i) / Data(i - 1)
         Next
         KaplanMaierSurivalRate = KaplanMaier
     End Function

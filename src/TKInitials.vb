@@ -17,8 +17,12 @@ Public Class TKInitials
     ''' </summary>
     Public Sub WriteResult()
 
-        ' The log Kow text converts implicitly to Double, so empty or non-numeric text throws
-        ' InvalidCastException before anything is written.
+        ' The log Kow text converts implicitly to Double, so empty or non-numeric text is refused
+        ' before anything is written.
+        If Not IsNumeric(LogKOWTextBox.Text) Then
+            MsgBox("Please enter a number for log Kow.", MsgBoxStyle.Question)
+            Exit Sub
+        End If
         Dim myTKRegressionModule As New TKRegression(LogKOWTextBox.Text, RegressionComboBox.Text, ReferenceTextBox.Text)
         Dim myRegressionValues(3) As Double
 

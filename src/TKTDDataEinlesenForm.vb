@@ -42,7 +42,8 @@ Public Class TKTDDataEinlesenForm
             myAdapter.Fill(myDataTable)
         Catch ex As Exception
             MsgBox(ex.ToString)
-
+            myConnection.Close()
+            Exit Sub
         End Try
 
         'The ListView code begins here
@@ -64,7 +65,7 @@ Public Class TKTDDataEinlesenForm
 
             For i As Integer = 1 To myDataTable.Columns.Count - 1
 
-                lvi.SubItems.Add(row(i))
+                lvi.SubItems.Add(If(IsDBNull(row(i)), "", row(i)))
 
             Next
 

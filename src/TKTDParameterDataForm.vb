@@ -46,12 +46,12 @@ Public Class TKTDParameterDataForm
 
         If Calibration = True Then
             ' The new row is appended last and stays in the Added state, so a later save inserts
-            ' it. Its first value fills the rowid column, and calisol indices 2 to 10 fill the
-            ' nine parameter columns in select order.
-            myData.Rows.Add((myData.Rows.Count + 1).ToString, "Substance", "Species", calisol(2).ToString, calisol(3).ToString, calisol(4).ToString, calisol(5).ToString, calisol(6).ToString, calisol(7).ToString, calisol(8).ToString, calisol(9).ToString, calisol(10).ToString, DateTime.Now.ToString, "Comment")
+            ' it. Its first value fills the rowid column with one above the highest rowid, and
+            ' calisol indices 2 to 10 fill the nine parameter columns in select order.
+            myData.Rows.Add((myData.Select().Select(Function(row) CLng(row(0))).DefaultIfEmpty(0).Max() + 1).ToString, "Substance", "Species", calisol(2).ToString, calisol(3).ToString, calisol(4).ToString, calisol(5).ToString, calisol(6).ToString, calisol(7).ToString, calisol(8).ToString, calisol(9).ToString, calisol(10).ToString, DateTime.Now.ToString, "Comment")
         Else
             ' Startwerte indices 0 to 8 fill the same nine columns as calisol 2 to 10 above.
-            myData.Rows.Add((myData.Rows.Count + 1).ToString, "Substance", "Species", Startwerte(0).ToString, Startwerte(1).ToString, Startwerte(2).ToString, Startwerte(3).ToString, Startwerte(4).ToString, Startwerte(5).ToString, Startwerte(6).ToString, Startwerte(7).ToString, Startwerte(8).ToString, DateTime.Now.ToString, "Comment")
+            myData.Rows.Add((myData.Select().Select(Function(row) CLng(row(0))).DefaultIfEmpty(0).Max() + 1).ToString, "Substance", "Species", Startwerte(0).ToString, Startwerte(1).ToString, Startwerte(2).ToString, Startwerte(3).ToString, Startwerte(4).ToString, Startwerte(5).ToString, Startwerte(6).ToString, Startwerte(7).ToString, Startwerte(8).ToString, DateTime.Now.ToString, "Comment")
         End If
 
 
@@ -142,9 +142,10 @@ Public Class TKTDParameterDataForm
 
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Exit Sub
         End Try
 
-        ' This runs after the Try block, so the highlight is cleared even when Update throws.
+        ' The highlight is cleared only once the rows are stored.
         For i = 0 To DataGridView1.ColumnCount - 1
             DataGridView1(i, DataGridView1.RowCount - 2).Style.ForeColor = System.Drawing.Color.Black
             DataGridView1(i, DataGridView1.RowCount - 2).Style.Font = New Font("Courier New", 10, FontStyle.Regular)

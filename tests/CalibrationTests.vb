@@ -30,7 +30,19 @@ Public Class CalibrationTests
 
     <Fact>
     Public Sub AddStudyListsItAndShowsItsData()
-        Dim cali = OpenCalibration("ExampleStudy.csv", "ExampleStudy.xlsx")
+        Dim cali = OpenCalibration()
+        ' A study with a survivors cell that is no number is reported and not kept.
+        Using answers As New DialogAnswers(ChangedStudy((13, 5, "x")))
+            cali.AddStudyButton.PerformClick()
+            Assert.Single(answers.Messages)
+        End Using
+        Assert.Equal(0, Module1.NumberStudies)
+        Assert.Equal(0, cali.StudyNameListView.Items.Count)
+        For Each study In {"ExampleStudy.csv", "ExampleStudy.xlsx"}
+            Using answers As New DialogAnswers(ExamplePath(study))
+                cali.AddStudyButton.PerformClick()
+            End Using
+        Next
         Assert.Equal(2, cali.StudyNameListView.Items.Count)
         Assert.Equal(2, cali.StudyComboBox2.Items.Count)
         cali.StudyComboBox2.SelectedIndex = 0
@@ -133,12 +145,25 @@ Public Class CalibrationTests
         Assert.Equal(cali.FitDataGrid.Item(2, 6).Value, cali.FitDataGrid.Item(2, 3).Value)
         Dim initials = Forms.TKInitials
         Assert.True(initials.Visible)
+        Using answers As New DialogAnswers()
+            initials.CalculateButton.PerformClick()
+            Assert.Equal({"Please enter a number for log Kow."}, answers.Messages)
+        End Using
         initials.LogKOWTextBox.Text = "4"
         initials.CalculateButton.PerformClick()
         ' log BCF = 0.85 * 4 - 0.7 and log(1/k_out) = 0.5 * 4 - 1 (the example regression).
         Assert.Equal(0.1, CDbl(cali.FitDataGrid.Item(2, 1).Value), 6)
         Assert.Equal(10 ^ 2.7 * 0.1, CDbl(cali.FitDataGrid.Item(2, 0).Value), 6)
         Assert.Equal(cali.FitDataGrid.Item(2, 0).Value, cali.FitDataGrid.Item(2, 4).Value)
+    End Sub
+
+    <Fact>
+    Public Sub HbButtonPairsEachTreatmentsMortalityWithItsOwnConcentration()
+        ' C1 (1 µg/L) has no animals: the median is fitted to C2 to C4 (2, 4 and 8 µg/L with
+        ' mortalities 0.25, 0.85 and 1), not to the concentrations one treatment lower.
+        Dim cali = OpenCalibration(ChangedStudy((11, 5, "0"), (12, 5, "0"), (13, 5, "0"), (14, 5, "0"), (15, 5, "0")))
+        cali.HbButton.PerformClick()
+        Assert.InRange(CDbl(cali.FitDataGrid.Item(2, 6).Value), 2.0, 4.0)
     End Sub
 
     <Fact>
@@ -172,9 +197,9 @@ Public Class CalibrationTests
         ' The fitted set is the new third row, after the two example sets.
         Dim grid = save.DataGridView1
         Assert.Equal(calisol(4), CDbl(grid.Item(5, 2).Value), 6)
-        ' The substance typed and ended with Return (into the new-row line), the species still in
-        ' edit when Save changes is clicked.
-        For Each edit In {New With {.Column = 1, .Text = "Typed substance", .Key = Keys.Enter}, New With {.Column = 2, .Text = "Typed species", .Key = Keys.None}}
+        ' The substance typed and ended with Return (into the new-row line), the comment emptied,
+        ' the species still in edit when Save changes is clicked.
+        For Each edit In {New With {.Column = 1, .Text = "Typed substance", .Key = Keys.Enter}, New With {.Column = 13, .Text = "", .Key = Keys.Enter}, New With {.Column = 2, .Text = "Typed species", .Key = Keys.None}}
             grid.CurrentCell = grid.Item(edit.Column, 2)
             grid.BeginEdit(True)
             grid.EditingControl.Text = edit.Text
@@ -190,5 +215,20 @@ Public Class CalibrationTests
         Assert.Equal(3, sets.ParametersListView.Items.Count)
         Assert.Equal({"Typed substance", "Typed species"}, {sets.ParametersListView.Items(2).SubItems(1).Text, sets.ParametersListView.Items(2).SubItems(2).Text})
         Assert.Equal(calisol(4), CDbl(sets.ParametersListView.Items(2).SubItems(5).Text), 6)
+        Assert.Equal("", sets.ParametersListView.Items(2).SubItems(13).Text)
+        ' The first set deleted and saved: a set saved next takes a rowid that is still free.
+        sets.Close()
+        grid.CurrentCell = grid.Item(1, 0)
+        grid.Rows(0).Selected = True
+        GetType(DataGridView).GetMethod("ProcessDataGridViewKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New KeyEventArgs(Keys.Delete)})
+        Using answers As New DialogAnswers()
+            save.SaveButton.PerformClick()
+            save.Close()
+            Forms.ResultForm.InsertButton.PerformClick()
+            Forms.TKTDParameterDataForm.SaveButton.PerformClick()
+            Assert.Equal({"saved changes", "saved changes"}, answers.Messages)
+        End Using
+        cali.Button1.PerformClick()
+        Assert.Equal({"2", "3", "4"}, Forms.TKTDDataEinlesenForm.ParametersListView.Items.Cast(Of ListViewItem)().Select(Function(item) item.Text).ToArray())
     End Sub
 End Class

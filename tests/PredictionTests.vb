@@ -71,6 +71,11 @@ Public Class PredictionTests
     <Fact>
     Public Sub ProfileFileIsReadAndScaledByTheExposureFactor()
         Dim prediction = OpenPrediction()
+        ' Cancel before any file was chosen leaves the screen as it was.
+        Using answers As New DialogAnswers()
+            prediction.ChooseInputFileButton.PerformClick()
+        End Using
+        Assert.Equal("", prediction.extConcTextBox.Text)
         Using answers As New DialogAnswers(ExamplePath("ExposureProfile.txt"))
             prediction.ChooseInputFileButton.PerformClick()
         End Using
@@ -89,6 +94,9 @@ Public Class PredictionTests
         result.SaftyMarginButton.PerformClick()
         Dim exposure = result.ResultChart.Series(1).Points
         Assert.Equal(4.0, exposure(24).YValue / exposure(72).YValue, 6)
+        ' Started again, the factor still doubles the file's values once.
+        prediction.StartButton.PerformClick()
+        Assert.Equal(8.0, ResultMatrix(24, 1, 1), 6)
     End Sub
 
     ''' <summary>Seconds from choosing the Report tab of a constant prediction until it is shown.</summary>
@@ -175,5 +183,13 @@ Public Class PredictionTests
         result.SaftyMarginButton.PerformClick()
         Dim large = CDbl(result.FactorLabel.Text.Replace("A factor of", ""))
         Assert.True(large > small AndAlso small > 1)
+        ' With the dominant rate, k_out (row 1) takes k_in's value in every run of the search.
+        Dim prediction = Forms.PredictionForm
+        prediction.DominantRateCheckBox.Checked = True
+        result.SaftyMarginButton.PerformClick()
+        Dim dominant = result.FactorLabel.Text
+        prediction.TKDataGrid.Item(2, 1).Value = 5.0
+        result.SaftyMarginButton.PerformClick()
+        Assert.Equal(dominant, result.FactorLabel.Text)
     End Sub
 End Class

@@ -71,6 +71,11 @@ Public Class ResultTests
         ' Numbers are 20 times the probabilities, so the squared residuals are 400 times larger.
         Assert.Equal(squaredNumbers, 400 * squaredProbabilities, 0)
         Assert.True(squaredNumbers > 0)
+        ' Every point after day 0 counts, the last one (day 4) too: at 2 µg/L 20, 19, 18 and 15 alive.
+        Dim alive = {20.0, 19.0, 18.0, 15.0}
+        Dim expected = Enumerable.Range(1, 4).Sum(Function(day) CDbl((alive(day - 1) - 20 * Module1.Studys(1).PredictedSurvivalProbability(24 * day, 4, 2)) ^ 2))
+        result.SDataComboBox.SelectedIndex = 0
+        Assert.Equal(expected, CDbl(result.StatistikDataGrid.Item(2, 5).Value), 2)
     End Sub
 
     <Fact>
@@ -180,6 +185,22 @@ Public Class ResultTests
         Dim grid = Forms.CaliValiForm.FitDataGrid
         Assert.InRange(refitted(1), CDbl(grid.Item(3, 2).Value) + 0.000001, unrefitted(1) * 1.001)
         Assert.InRange(refitted(2), unrefitted(2) * 0.999, CDbl(grid.Item(4, 2).Value) - 0.000001)
+    End Sub
+
+    <Fact>
+    Public Sub BoundsInsideTheIntervalAreItsLimitsAndTheirPointsKeepEveryParameter()
+        Dim result = Calibrated(fitted:={2, 8})
+        Dim grid = Forms.CaliValiForm.FitDataGrid
+        grid.Item(3, 2).Value = calisol(4) * 0.95
+        grid.Item(4, 2).Value = calisol(4) * 1.05
+        Dim killingRate = KillingRateInterval(result, False)
+        Assert.Equal(calisol(4) * 0.95, killingRate(1), 5)
+        Assert.Equal(calisol(4) * 1.05, killingRate(2), 5)
+        ' The joint region's rows: index, LL value, the nine parameters (h_b last) and the statistic.
+        Dim lines = File.ReadAllLines(Path.Combine(Folder, "False", "ConfidenceIntervals.txt"))
+        Dim rows = lines.SkipWhile(Function(l) Not l.StartsWith("Index" & vbTab & "LL-Value")).Skip(1).TakeWhile(Function(l) l <> "").ToList()
+        Assert.NotEmpty(rows)
+        Assert.All(rows, Sub(row) Assert.True(CDbl(row.Split(vbTab(0))(10)) > 0, row))
     End Sub
 
     <Fact>

@@ -39,6 +39,11 @@ Public Class RuleTests
         Dim expected = (1 - 1 / (1 + (internal / 5) ^ -3)) * Math.Exp(-0.01 * 4)
         Assert.Equal(expected, Day4(model, 8, True), 6)
         Assert.Equal(expected, Day4(model, 8, False), 2)
+        ' A small relative-change bound stops refining at the sub-step limit, as in GUTS-SD.
+        Dim exposure(1, 1) As Double
+        exposure(0, 1) = 8
+        exposure(1, 1) = 8
+        Assert.Equal(Day4(model, 8, False), model.Run(1 / 24, 4, 1, {0.0, 5.0}, exposure, True, 0.000001, 0.001, 1)(96, 4, 1), 2)
     End Sub
 
     <Fact>
@@ -59,6 +64,8 @@ Public Class RuleTests
         Dim off As New Statisics({20, 15, 9, 4}, {19, 16, 8, 5}, 4)
         ' Model error: 100 / mean * sqrt(squared residuals / chi-square 95% quantile for 2 df).
         Assert.Equal(100 / 12 * Math.Sqrt(4 / 5.99146455), off.ChiSquareModelError(2), 6)
+        ' The normal log likelihood: n / 2 times the log of the squared residuals, once.
+        Assert.Equal(2 * Math.Log(4), off.NormalLogLikelihood(off.Observed, off.Calculated, 4), 9)
     End Sub
 
     <Fact>

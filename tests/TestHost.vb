@@ -34,6 +34,17 @@ Friend Module TestHost
         Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHost).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "examples", name))
     End Function
 
+    ''' <summary>A copy of the example study with cells changed, each (row, column, text) counted from 0.</summary>
+    Public Function ChangedStudy(ParamArray cells() As (Row As Integer, Column As Integer, Text As String)) As String
+        Dim rows = File.ReadAllLines(ExamplePath("ExampleStudy.csv")).Select(Function(line) line.Split(","c)).ToArray()
+        For Each cell In cells
+            rows(cell.Row)(cell.Column) = cell.Text
+        Next
+        Dim changed = Path.Combine(Path.GetTempPath(), "study-" & Guid.NewGuid().ToString("N") & ".csv")
+        File.WriteAllLines(changed, rows.Select(Function(row) String.Join(",", row)))
+        Return changed
+    End Function
+
     ''' <summary>The program's default form instances.</summary>
     Public ReadOnly Property Forms As Global.GUTS3s.My.MyProject.MyForms
         Get

@@ -49,6 +49,18 @@ Public Class VerificationTests
     End Sub
 
     <Fact>
+    Public Sub ConcentrationsMissingAtOtherTimesInEachTreatmentStayWithTheirTimes()
+        ' C1 (1 µg/L) lacks its day 2 value, C2 (2 µg/L) its day 3 value.
+        Dim vali = OpenVerification(ChangedStudy((13, 4, ""), (14, 7, "")))
+        vali.ExactCheckBox.Checked = False
+        vali.StartButton.PerformClick()
+        For Each row In {36, 60, 84, 96}
+            Assert.Equal(1.0, Module1.Studys(1).PredictedSurvivalProbability(row, 1, 1), 6)
+            Assert.Equal(2.0, Module1.Studys(1).PredictedSurvivalProbability(row, 1, 2), 6)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ClosedScreenReopensInTheOtherMode()
         Dim vali = OpenVerification()
         Assert.Equal("Verification", vali.Text)
