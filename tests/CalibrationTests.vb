@@ -168,10 +168,14 @@ Public Class CalibrationTests
 
     <Fact>
     Public Sub DatabaseButtonCopiesOneCheckedSetIntoBothGrids()
+        ' The second set stored without date and comment (NULL).
+        Dim database = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "Data", "Modeleingabedaten.sqlite")
+        Process.Start("sqlite3", $"""{database}"" ""UPDATE TKTDDatenbank SET Date = NULL, Comment = NULL WHERE rowid = 2""").WaitForExit()
         Dim cali = OpenCalibration()
         cali.Button1.PerformClick()
         Dim sets = Forms.TKTDDataEinlesenForm
         Assert.Equal(2, sets.ParametersListView.Items.Count)
+        Assert.Equal({"", ""}, {sets.ParametersListView.Items(1).SubItems(12).Text, sets.ParametersListView.Items(1).SubItems(13).Text})
         Using answers As New DialogAnswers()
             sets.OKButton.PerformClick()
             sets.ParametersListView.Items(0).Checked = True
@@ -197,9 +201,9 @@ Public Class CalibrationTests
         ' The fitted set is the new third row, after the two example sets.
         Dim grid = save.DataGridView1
         Assert.Equal(calisol(4), CDbl(grid.Item(5, 2).Value), 6)
-        ' The substance typed and ended with Return (into the new-row line), the comment emptied,
-        ' the species still in edit when Save changes is clicked.
-        For Each edit In {New With {.Column = 1, .Text = "Typed substance", .Key = Keys.Enter}, New With {.Column = 13, .Text = "", .Key = Keys.Enter}, New With {.Column = 2, .Text = "Typed species", .Key = Keys.None}}
+        ' The substance typed and ended with Return (into the new-row line), the species still in
+        ' edit when Save changes is clicked.
+        For Each edit In {New With {.Column = 1, .Text = "Typed substance", .Key = Keys.Enter}, New With {.Column = 2, .Text = "Typed species", .Key = Keys.None}}
             grid.CurrentCell = grid.Item(edit.Column, 2)
             grid.BeginEdit(True)
             grid.EditingControl.Text = edit.Text
@@ -215,7 +219,6 @@ Public Class CalibrationTests
         Assert.Equal(3, sets.ParametersListView.Items.Count)
         Assert.Equal({"Typed substance", "Typed species"}, {sets.ParametersListView.Items(2).SubItems(1).Text, sets.ParametersListView.Items(2).SubItems(2).Text})
         Assert.Equal(calisol(4), CDbl(sets.ParametersListView.Items(2).SubItems(5).Text), 6)
-        Assert.Equal("", sets.ParametersListView.Items(2).SubItems(13).Text)
         ' The first set deleted and saved: a set saved next takes a rowid that is still free.
         sets.Close()
         grid.CurrentCell = grid.Item(1, 0)
