@@ -44,14 +44,16 @@ Public Class TKTDParameterDataForm
             MsgBox(ex.ToString)
         End Try
 
+        ' The new row's rowid: one above the highest stored one.
+        Dim newRowid As String = (myData.Select().Select(Function(row) CLng(row(0))).DefaultIfEmpty(0).Max() + 1).ToString
         If Calibration = True Then
             ' The new row is appended last and stays in the Added state, so a later save inserts
-            ' it. Its first value fills the rowid column with one above the highest rowid, and
-            ' calisol indices 2 to 10 fill the nine parameter columns in select order.
-            myData.Rows.Add((myData.Select().Select(Function(row) CLng(row(0))).DefaultIfEmpty(0).Max() + 1).ToString, "Substance", "Species", calisol(2).ToString, calisol(3).ToString, calisol(4).ToString, calisol(5).ToString, calisol(6).ToString, calisol(7).ToString, calisol(8).ToString, calisol(9).ToString, calisol(10).ToString, DateTime.Now.ToString, "Comment")
+            ' it. Its first value fills the rowid column, and calisol indices 2 to 10 fill the
+            ' nine parameter columns in select order.
+            myData.Rows.Add(newRowid, "Substance", "Species", calisol(2).ToString, calisol(3).ToString, calisol(4).ToString, calisol(5).ToString, calisol(6).ToString, calisol(7).ToString, calisol(8).ToString, calisol(9).ToString, calisol(10).ToString, DateTime.Now.ToString, "Comment")
         Else
             ' Startwerte indices 0 to 8 fill the same nine columns as calisol 2 to 10 above.
-            myData.Rows.Add((myData.Select().Select(Function(row) CLng(row(0))).DefaultIfEmpty(0).Max() + 1).ToString, "Substance", "Species", Startwerte(0).ToString, Startwerte(1).ToString, Startwerte(2).ToString, Startwerte(3).ToString, Startwerte(4).ToString, Startwerte(5).ToString, Startwerte(6).ToString, Startwerte(7).ToString, Startwerte(8).ToString, DateTime.Now.ToString, "Comment")
+            myData.Rows.Add(newRowid, "Substance", "Species", Startwerte(0).ToString, Startwerte(1).ToString, Startwerte(2).ToString, Startwerte(3).ToString, Startwerte(4).ToString, Startwerte(5).ToString, Startwerte(6).ToString, Startwerte(7).ToString, Startwerte(8).ToString, DateTime.Now.ToString, "Comment")
         End If
 
 

@@ -30,19 +30,7 @@ Public Class CalibrationTests
 
     <Fact>
     Public Sub AddStudyListsItAndShowsItsData()
-        Dim cali = OpenCalibration()
-        ' A study with a survivors cell that is no number is reported and not kept.
-        Using answers As New DialogAnswers(ChangedStudy((13, 5, "x")))
-            cali.AddStudyButton.PerformClick()
-            Assert.Single(answers.Messages)
-        End Using
-        Assert.Equal(0, Module1.NumberStudies)
-        Assert.Equal(0, cali.StudyNameListView.Items.Count)
-        For Each study In {"ExampleStudy.csv", "ExampleStudy.xlsx"}
-            Using answers As New DialogAnswers(ExamplePath(study))
-                cali.AddStudyButton.PerformClick()
-            End Using
-        Next
+        Dim cali = OpenCalibration("ExampleStudy.csv", "ExampleStudy.xlsx")
         Assert.Equal(2, cali.StudyNameListView.Items.Count)
         Assert.Equal(2, cali.StudyComboBox2.Items.Count)
         cali.StudyComboBox2.SelectedIndex = 0
@@ -58,6 +46,13 @@ Public Class CalibrationTests
         ' The study's unit goes to the killing rate (row 2) and the thresholds (rows 3 and 6).
         Assert.StartsWith("1/(µg/L)", CStr(cali.TKDataGrid.Item(3, 2).Value))
         Assert.Equal("µg/L", cali.TKDataGrid.Item(3, 3).Value)
+        ' A study with a survivors cell that is no number is reported and not kept.
+        Using answers As New DialogAnswers(ChangedStudy((13, 5, "x")))
+            cali.AddStudyButton.PerformClick()
+            Assert.Single(answers.Messages)
+        End Using
+        Assert.Equal(2, Module1.NumberStudies)
+        Assert.Equal(2, cali.StudyNameListView.Items.Count)
     End Sub
 
     <Fact>
