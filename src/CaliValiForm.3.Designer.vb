@@ -1,4 +1,0 @@
-Partial Class CaliValiForm
-    Inherits System.Windows.Forms.Form
-
-End Class
