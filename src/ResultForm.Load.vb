@@ -1,5 +1,5 @@
 Imports System.Data.Sqlite
-Imports Microsoft.Solver.Foundation.Solvers
+Imports Microsoft.SolverFoundation.Solvers
 Imports System.Windows.Forms.DataVisualization.Charting
 Imports System.Math
 
