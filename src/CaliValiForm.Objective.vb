@@ -5,34 +5,34 @@ Imports System.Windows.Forms
 Partial Public Class CaliValiForm
     Inherits System.Windows.Forms.Form
 
-    Public Function testingInitials(NumInitials As Object, TotalNumParameters As Object) As Double(,)
+    Public Function testingInitials(NumInitials As Integer, TotalNumParameters As Integer) As Double(,)
         Dim parameterSet() As Double
         ' Row 0 holds the current start values and rows 1 to NumInitials hold random sets. The
         ' last column stores each set's fit value.
-        Dim initials(CInt(NumInitials), CInt(TotalNumParameters)) As Double
-        ReDim parameterSet(CInt(TotalNumParameters))
+        Dim initials(NumInitials, TotalNumParameters) As Double
+        ReDim parameterSet(TotalNumParameters)
         Dim objValue As Double = Zielfunktionswert(Module1.Startwerte)
-        Dim p, s, x As Object
+        Dim p, s, x As Integer
 
         For p = 0 To TotalNumParameters - 1
-            initials(0, CInt(p)) = Module1.Startwerte(CInt(p))
+            initials(0, p) = Module1.Startwerte(p)
         Next
-        initials(0, CInt(TotalNumParameters)) = objValue
+        initials(0, TotalNumParameters) = objValue
 
         For s = 0 To NumInitials - 1
             For x = 0 To TotalNumParameters - 1
-                initials(CInt(s + 1), CInt(x)) = Module1.Uniform(Module1.UntereGrenzen(CInt(x)), Module1.ObereGrenzen(CInt(x)))
-                parameterSet(CInt(x)) = initials(CInt(s + 1), CInt(x))
+                initials(s + 1, x) = Module1.Uniform(Module1.UntereGrenzen(x), Module1.ObereGrenzen(x))
+                parameterSet(x) = initials(s + 1, x)
             Next
             objValue = Zielfunktionswert(parameterSet)
-            initials(CInt(s + 1), CInt(TotalNumParameters)) = objValue
+            initials(s + 1, TotalNumParameters) = objValue
         Next
 
         Return initials
     End Function
 
     Public Sub Parametereinlesen()
-        Dim treatment, timePoint, treat As Object
+        Dim treatment, timePoint, treat As Integer
         Dim count, rowIndex, studyIndex As Integer
         Dim concentrations(,) As Double
         Dim times() As Double
@@ -67,7 +67,7 @@ Partial Public Class CaliValiForm
             ReDim times(study.NumberTimePoints - 1)
 
             For treatment = 1 To study.NumberTreatments - 1
-                concentrations(0, CInt(treatment)) = study.ExtKonzData(0, treatment)
+                concentrations(0, treatment) = study.ExtKonzData(0, treatment)
                 times(0) = study.MeasuredTime(0)
                 ' count restarts for every treatment, and every treatment keeps the same time points,
                 ' so all of them share times.
@@ -77,7 +77,7 @@ Partial Public Class CaliValiForm
                     ' negative are kept. Time point 0 is always kept.
                     If Enumerable.Range(1, study.NumberTreatments - 1).All(Function(t) study.ExtKonzData(timePoint, t) >= 0) Then
                         count = count + 1
-                        concentrations(count, CInt(treatment)) = study.ExtKonzData(timePoint, treatment)
+                        concentrations(count, treatment) = study.ExtKonzData(timePoint, treatment)
                         times(count) = study.MeasuredTime(timePoint)
                     End If
                 Next
@@ -92,10 +92,10 @@ Partial Public Class CaliValiForm
                 For treat = 1 To study.NumberTreatments - 1
                     meanValue = 0
                     For k = 0 To count
-                        meanValue += concentrations(k, CInt(treat)) / (count + 1)
+                        meanValue += concentrations(k, treat) / (count + 1)
                     Next
-                    concentrations(0, CInt(treat)) = meanValue
-                    concentrations(1, CInt(treat)) = meanValue
+                    concentrations(0, treat) = meanValue
+                    concentrations(1, treat) = meanValue
                 Next
             End If
 

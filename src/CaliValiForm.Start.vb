@@ -8,7 +8,7 @@ Partial Public Class CaliValiForm
     Inherits System.Windows.Forms.Form
 
     Private Sub DataComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles DataComboBox.SelectedIndexChanged
-        Dim i, j, k As Object
+        Dim i, j, k As Integer
 
         ' Studys is 1-based, so combo index 0 maps to Studys(1). An empty slot leaves the grid as
         ' it is.

@@ -111,7 +111,7 @@ Module Module1
         Dim n As Double
         Dim LogData(Datalen) As Double
 
-        n = CDbl(Datalen.ToString) - 1
+        n = Datalen - 1
         For i = 0 To n
             LogData(i) = Math.Log(Data(i))
         Next
@@ -486,22 +486,22 @@ Module Module1
                         Values(depth, width) = DataMatrix(depth, ColIndex, width)
                     Next
                 Next
-                Dim SoItIs As Double = linreg.FindMax(Values, New Integer() {ValueFormat * NumOfDays + 1, NumOfConc + 1})
-                If SoItIs > 0 Then
+                Dim MaximumValue As Double = linreg.FindMax(Values, New Integer() {ValueFormat * NumOfDays + 1, NumOfConc + 1})
+                If MaximumValue > 0 Then
                     ' exp is log10 of the maximum plus one, rounded to an Integer. A maximum of
                     ' 0.004 gives -1 and the label format "0.000", and 37 gives 3. Math.Round
                     ' accepts at most 15 digits, so a maximum near 1e15 or above makes it throw.
-                    exp = Math.Log10(SoItIs) + 1
-                    Dim Noesen As String = ""
+                    exp = Math.Log10(MaximumValue) + 1
+                    Dim LabelFormat As String = ""
                     If exp < 0 Then
-                        Noesen = "0."
+                        LabelFormat = "0."
                         For i = 0 To Math.Abs(exp) + 1
-                            Noesen = Noesen & "0"
+                            LabelFormat = LabelFormat & "0"
                         Next i
-                        .ChartAreas(0).AxisY.LabelStyle.Format = "{0:" & Noesen & "}"
-                        .ChartAreas(0).AxisY.Maximum = SoItIs
+                        .ChartAreas(0).AxisY.LabelStyle.Format = "{0:" & LabelFormat & "}"
+                        .ChartAreas(0).AxisY.Maximum = MaximumValue
                     Else
-                        .ChartAreas(0).AxisY.Maximum = Math.Round(SoItIs, exp)
+                        .ChartAreas(0).AxisY.Maximum = Math.Round(MaximumValue, exp)
                     End If
                 Else
                     .ChartAreas(0).AxisY.Maximum = 1
@@ -1066,7 +1066,7 @@ Module Module1
         ' and 1.236 becomes 1.24. Values below the rounded minimum still fall into class 1.
         Minimum = CDbl(Format(100 * Minimum, "0.00")) / 100
         Minimum = Minimum * 100
-        Minimum = CInt((Minimum)) / 100
+        Minimum = CInt(Minimum) / 100
         Maximum = BerechneMaximum(Daten, AnzahlWerte)
         Maximum = CDbl(Format(100 * Maximum, " 0.00 ")) / 100
         ' Adding 0.005 before rounding to two decimals lifts the top, so 2.341 becomes 2.35. With

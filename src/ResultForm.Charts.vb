@@ -351,7 +351,7 @@ Partial Public Class ResultForm
         ' The study list is zero-based while Studys starts at 1, hence the + 1. Colours are reset
         ' to the defaults before each redraw.
         PaintDefaultColors(Studys(StudyComboBox.SelectedIndex + 1).NumberTreatments)
-        For ii As Object = 0 To (Studys(StudyComboBox.SelectedIndex + 1).NumberTreatments - 1)
+        For ii As Integer = 0 To (Studys(StudyComboBox.SelectedIndex + 1).NumberTreatments - 1)
             ColorVector(ii) = DefaultColorVector(ii)
         Next
         DrawChart(ResultChart, Studys(StudyComboBox.SelectedIndex + 1).PredictedSurvivalProbability, DiagrammComboBox.SelectedIndex + 1, Studys(StudyComboBox.SelectedIndex + 1).NumberTreatments - 1, Studys(StudyComboBox.SelectedIndex + 1).MeasuredTime(Studys(StudyComboBox.SelectedIndex + 1).NumberTimePoints - 1), 24, DiagrammComboBox.Text, True, CICheckBox.Checked, PostLBMatrix, PostUBMatrix, StudyComboBox.SelectedIndex + 1)

@@ -124,7 +124,6 @@ Partial Public Class ResultForm
         Processes.Show()
         Processes.StatusTextBox.Text = ""
         Processes.Text = "Active processes"
-        Dim x1 As Object
         stoppen = False
         ' The same button starts and stops the run; a click while it reads "Stop" only sets
         ' stoppen and restores the label.
