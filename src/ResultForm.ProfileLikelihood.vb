@@ -60,10 +60,9 @@ Partial Public Class ResultForm
     End Sub
 
     Sub StepwiseProfileLikelihood()
-        Dim ObjFuncOpt As Double = (0)
+        Dim ObjFuncOpt As Double = 0
         Dim dparam As Double = 0.01
         Dim breite As Double = 0
-        Dim zielfunktionsvalue As Double
         Dim i As Integer = 1
         ' 3.841433 is the 0.95 quantile of the chi-square distribution with one degree of freedom.
         Dim Chi2QuantilAlpha1Sigma1 As Double = 3.841433
